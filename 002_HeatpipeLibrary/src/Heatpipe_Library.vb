@@ -23,6 +23,10 @@ End Enum
 Public Enum FinType
     Louvre
     Ripple
+    ''' <summary>
+    ''' The heat-recovery name for the louvre fin: the same fin, so the same value.
+    ''' </summary>
+    Amcoil = Louvre
 End Enum
 ''' <summary>
 ''' No is 0 and Yes is 1, so a converted value reads as a flag.
@@ -86,11 +90,16 @@ Public Enum DrainpanType
     Sloping_Drainpan_Stainless_Sheet
     Perforated_Base_Galvanised_Sheet
     Perforated_Base_Stainless_Sheet
+    None = No_Drainpan
 End Enum
 Public Enum CasingMat
     Galvanised
     Stainless_304
     Stainless_316
+    ''' <summary>
+    ''' Rolled mild steel held to stock is the galvanised sheet, costed at 5.65 as value 0.
+    ''' </summary>
+    Mild_Steel = Galvanised
 End Enum
 ''' <summary>
 ''' Single-member enums like this one exist only to tell apart overloads that share the same numeric
