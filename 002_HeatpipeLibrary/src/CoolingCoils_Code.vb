@@ -805,6 +805,7 @@ Friend Class HorseshoeCosting
         mTFC = mTFC + 80
 
         mTCW0 = mTWP0 * mTFC * 4 * 1.519 / 1000000
+        End_Plate_Cost = mTCW0
 
     End Function
 
