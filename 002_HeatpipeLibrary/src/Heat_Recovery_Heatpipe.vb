@@ -1300,7 +1300,7 @@ Public Class Heat_Recovery_Heatpipe
 
         Dim eh As New ErrorHandler
         eh.Fin_Material(Application_Type, Fin_Material, Me.GetType.Name, mFinType)
-        eh.checkTempRangesHPHR(OptSelection, OptWetBulb, OptCooling, mExtract_Off.Wet_Bulb, mExtract_Off.Dry_Bulb, mExtract_Off.Relative_Humidity, mExtract_On.Dry_Bulb, mExtract_On.Wet_Bulb, mExtract_On.Relative_Humidity, mSupply_On.Dry_Bulb, mSupply_On.Wet_Bulb, mSupply_On.Relative_Humidity, mSupply_Off.Dry_Bulb, mSupply_Off.Wet_Bulb, mSupply_Off.Relative_Humidity, Air_Velocity_Supply, Air_Velocity_Extract, Air_Volume_Supply, Air_Volume_Extract) '========== Added for Wetbulk Checking==========
+        eh.checkTempRangesHPHR(OptSelection, OptWetBulb, OptCooling, mExtract_Off.Dry_Bulb, mExtract_Off.Wet_Bulb, mExtract_Off.Relative_Humidity, mExtract_On.Dry_Bulb, mExtract_On.Wet_Bulb, mExtract_On.Relative_Humidity, mSupply_On.Dry_Bulb, mSupply_On.Wet_Bulb, mSupply_On.Relative_Humidity, mSupply_Off.Wet_Bulb, mSupply_Off.Dry_Bulb, mSupply_Off.Relative_Humidity, Air_Velocity_Supply, Air_Velocity_Extract, Air_Volume_Supply, Air_Volume_Extract) '========== Added for Wetbulk Checking==========
         eh.SupplyExtractFinnedLengthRatio(Finned_Length_Supply, Finned_Length_Extract)
         eh.HeightAndWidthHPHR(Finned_Length_Supply, Finned_Length_Extract, Width)
         eh.SupplySideFaceVelocityCheckHR(Air_Velocity_Supply)
@@ -2740,7 +2740,7 @@ Public Class Heat_Recovery_Heatpipe
     End Property
     Friend Sub BinData()
         Dim mbd As New BinData(Me)
-        mBD = mbd
+        Me.mBD = mbd
     End Sub
     Friend Property Bin_Data() As BinData
         Get
