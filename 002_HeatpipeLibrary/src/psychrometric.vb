@@ -221,7 +221,7 @@ Public Class Psychrometric
 
         An = Math.Log(Temp)
         'Based ASHRAE Fundamentals Handbook 1997 Chapter 6 Page 6.3
-        Dpt = 6.54 + (14.526 * An) + (0.7389 * An ^ 2) + (0.09486 * An ^ 3) + 0.4569 * (VP ^ 0.1984)
+        Dpt = 6.54 + (14.526 * An) + (0.7389 * An ^ 2) + (0.09486 * An ^ 3) + 0.4569 * (Temp ^ 0.1984)
         If Dpt < 0 Then
             Dpt = 6.09 + (12.608 * An) + (0.4959 * An ^ 2)
         End If

@@ -1,0 +1,81 @@
+Imports Heatpipe_Library
+Imports Xunit
+
+''' <summary>
+''' H5 the cooling coil between the heat-pipe legs, H6 bin savings and H7 the psychrometric and
+''' unit utilities.
+''' </summary>
+Public Class CoolingCoilAndUtilityTests
+
+    <Theory>
+    <InlineData(CoilType.Water)>
+    <InlineData(CoilType.Referigerant)>
+    Public Sub Cooling_coil_is_sized_for_the_air_off_the_heat_pipe(fluid As CoilType)
+        Dim cc As New Combination_Heatpipe
+        Dim c As Combination = cc
+        c.Air_Off_Heatpipe_Precool(26, 21)
+        c.Air_Off_Cooling_Coill(13)
+        If fluid = CoilType.Water Then c.Fluid_Side_Data(7, 12) Else c.Fluid_Side_Data(5, Tube.Plain_Tube, Ref_Type.R22)
+        c.Cooling_Coil_Properties(1000, 1200, 2.0, FinMat_CC.Aluminium_015_Rippled, TubeDia.Tube_Dia_12mm)
+        c.go()
+
+        Dim r = cc.Cooling_Coil_Outputs
+        Assert.StartsWith(If(fluid = CoilType.Water, "12W", "12D"), r.Cooling_Coil_Code)
+        Assert.EndsWith($"{r.Fins_Per_Inch}.{r.No_Of_Rows}-31Tx1200", r.Cooling_Coil_Code)
+        Assert.InRange(r.Fins_Per_Inch, 6, 14)
+        ' Air at 26/21 cooled to 13 condenses, so the duty exceeds the sensible load.
+        Assert.True(r.Duty > 2.0 * 1.21 * 1.02 * (26 - 13))
+        Assert.Equal("Unlikely", r.Moisture_Carryover)
+        Assert.True(r.Fluid_Pressure_Drop > 0 AndAlso r.Air_Pressure_Drop > 0 AndAlso cc.Weight > 0)
+        If fluid = CoilType.Water Then Assert.Equal(r.Duty / (4.19 * 5), r.Fluid_Flow_Rate, 0.05)
+        Assert.True(r.Fluid_Flow_Rate > 0)
+
+        c.Costing(CasingMat.Galvanised, DrainpanType.Flat_Drainpan_Galvanised_Sheet, 2, 500, 200, 300, 0, 0, 0, 0)
+        Assert.True(cc.Ex_Works_Price_UK > 0)
+    End Sub
+
+    <Fact>
+    Public Sub Bin_data_saves_in_the_bins_warmer_than_the_coil_off_air()
+        Dim bd As New BinData(Country.United_Kingdom_London, 0.5, 12, 2.0, 0.1, 12000)
+        Dim cash As Double = 0
+        For i = 1 To 10
+            Dim bin = CDbl(CallByName(bd.Dry_Bulb, "Dry_Bulb_" & i, CallType.Get))
+            Dim kWh = CDbl(CallByName(bd.Energy_Saving, "Overall_kWh_Saving_" & i, CallType.Get))
+            Assert.Equal(bin + 0.5 * (12 - bin), CDbl(CallByName(bd.Dry_Bulb_2, "Dry_Bulb_" & i, CallType.Get)), 9)
+            Assert.Equal(bin > 12, kWh > 0)
+            cash += CDbl(CallByName(bd.Cash_Saving, "Overall_Cash_Saving_" & i, CallType.Get))
+        Next
+        Assert.True(cash > 0)
+        Assert.Equal(cash, bd.Total_Cash_Saving)
+        Assert.Equal(12000 / cash * 12, bd.Payback_Period, 9)
+    End Sub
+
+    <Fact>
+    Public Sub Psychrometrics_and_conversions_give_chart_values()
+        Dim ps As New Psychrometric
+        Dim w = ps.Humidity_Ratio_RH(20, 50)
+        Dim wb = ps.Wet_Bulb_Temperature(20, 50, w)
+        Assert.Equal(0.00726, w, 5)
+        Assert.Equal(50, ps.Relative_Humidity(20, w), 6)
+        Assert.InRange(ps.Enthalpy(20, w), 38.4, 38.7)
+        Assert.InRange(wb, 13.6, 13.9)
+        Assert.InRange(ps.DewPointTemperature(20, 50), 9.1, 9.4)
+
+        ' Air works in Pa and J/kg and must agree with the chart above.
+        Dim a As New Air, p = 101325.0
+        Assert.Equal(w, a.W_wet_bulb(p, 20, wb), 4)
+        Dim dew = a.t_dew_point(p, 20, wb)
+        Assert.Equal(ps.DewPointTemperature(20, 50), dew, 1)
+        Assert.Equal(wb, a.t_wet_bulb(p, 20, dew), 1)
+        Assert.Equal(wb, a.wb_enthalpy_db(p, 20, a.enthalpy_dew_point(p, 20, dew)), 1)
+        Assert.Equal(15, a.saturated_temperature_from_enthalpy(p, a.enthalpy_dew_point(p, 15, 15)), 3)
+        Assert.InRange(a.heat_capacity_wet_bulb(p, 20, wb), 1015, 1025)
+
+        Dim c As New Conversion
+        Assert.Equal(100, c.Celcius(212))
+        Assert.Equal(2119, c.cfm(1))
+        Assert.Equal(50, c.Round_10(41))
+        Assert.Equal(200, c.Round_100(101))
+    End Sub
+
+End Class
