@@ -8,16 +8,20 @@ Public Class DataTests
     Private Shared ReadOnly DataFile As String = IO.Path.Combine(AppContext.BaseDirectory, "Data", "garverel.dat")
 
     <Fact>
-    Public Sub GetProductsListsTheFanGroupsOfTheDataFileItIsGiven()
+    Public Sub GetProductsAndSelectionReadTheDataFileTheyAreGiven()
         Assert.Equal({"AXL", "CBD", "CEC"}, New SimpleSelection().GetProducts())
 
         Dim Copy As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".dat")
         IO.File.Copy(DataFile, Copy)
         Using Connection As New SqliteConnection("Data Source=" & Copy & ";Pooling=False")
             Connection.Open()
-            Call New SqliteCommand("DELETE FROM tFanGroups WHERE fFanGroupId = 'AXL'", Connection).ExecuteNonQuery()
+            Call New SqliteCommand("DELETE FROM tFanGroups WHERE fFanGroupId = 'AXL'; DELETE FROM tLimits", Connection).ExecuteNonQuery()
         End Using
-        Assert.Equal({"CBD", "CEC"}, New SimpleSelection().GetProducts(Nothing, Copy))
+        Dim Plugin As New SimpleSelection
+        Assert.Equal({"CBD", "CEC"}, Plugin.GetProducts(Nothing, Copy))
+        ' The selection's limits come from the same file.
+        Assert.Empty(Plugin.Selection(New List(Of String) From {"CBD"}, New GarverelSelectionInformation With {.Volume = 1.0, .Pressure = 500}, Copy))
+        Assert.All(Plugin.ResultInfo, Sub(Result) Assert.StartsWith("2000", Result.RejectionText))
     End Sub
 
     Private Shared Function Column(Table As DataTable, Name As String) As Object()
@@ -83,7 +87,7 @@ Public Class DataTests
         Assert.True(Active.NumberBelts >= 1 AndAlso Active.NumberBelts * Active.BeltPower >= Active.MotorKW)
         Assert.True(Math.Abs(Active.ActualCentres - 500) < 200)
 
-        Dim None As Drives = Plugin.SelectDrives(Fan, New DriveInformation With {.Distance = 500})
+        Dim None As Drives = Plugin.SelectDrives(Fan, New DriveInformation With {.Distance = 500}, DataFile)
         Assert.Equal(0, None.Count)
         Assert.Equal("No Drive Found", None.RejectionString)
     End Sub
