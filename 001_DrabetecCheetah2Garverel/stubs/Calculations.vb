@@ -110,7 +110,7 @@ Public Class FEI
     ''' IncludeDrive is not read: the framework stand-in holds no drive losses.
     ''' </summary>
     Public Shared Function CalculateFEI(Fan As Fan, PressureType As Constants.PressureType, IncludeMotor As Boolean, IncludeDrive As Boolean) As Double
-        Dim Q As Double = Conversion.ChangeVolumeUnit(Fan.SelectionVolume, Fan.SelectionInformation.VolumeUnit, Constants.VolumeUnit.MetrePerSecond, Constants.VolumeType.AtAnyOtherTemperature, Constants.VolumeType.AtAnyOtherTemperature, Nothing, False)
+        Dim Q As Double = EnergyCalculation.Volume(Fan)
         Dim ReferencePower As Double = (Q + 0.118) * (Fan.SelectionPressure + 100) / (1000 * 0.6)
         Dim FanPower As Double = EnergyCalculation.InputPower(Fan, IncludeMotor)
         Return If(FanPower > 0, ReferencePower / FanPower, 0)
@@ -138,10 +138,15 @@ Public Class EnergyCalculation
 
     ''' <summary>Options is not read by this stand-in.</summary>
     Public Sub CalculateEnergy(Fan As Fan, Options As Object)
-        Dim Q As Double = Conversion.ChangeVolumeUnit(Fan.SelectionVolume, Fan.SelectionInformation.VolumeUnit, Constants.VolumeUnit.MetrePerSecond, Constants.VolumeType.AtAnyOtherTemperature, Constants.VolumeType.AtAnyOtherTemperature, Nothing, False)
+        Dim Q As Double = EnergyCalculation.Volume(Fan)
         Output = New EnergyOutput With {.KWh = Quantity * InputPower(Fan, IncludeMotor)}
         If Q > 0 Then Output.SpecificFanPower = Output.KWh / (Quantity * Q)
     End Sub
+
+    ''' <summary>The fan's selection volume in m³/s.</summary>
+    Friend Shared Function Volume(Fan As Fan) As Double
+        Return Conversion.ChangeVolumeUnit(Fan.SelectionVolume, Fan.SelectionInformation.VolumeUnit, Constants.VolumeUnit.MetrePerSecond, Constants.VolumeType.AtAnyOtherTemperature, Constants.VolumeType.AtAnyOtherTemperature, Nothing, False)
+    End Function
 
     ''' <summary>Shaft power in kW, divided by the active motor's efficiency when IncludeMotor is set and it has one.</summary>
     Friend Shared Function InputPower(Fan As Fan, IncludeMotor As Boolean) As Double
