@@ -136,8 +136,9 @@ Public Class DataLayer
     ''' <summary>
     ''' Belt drives for the fan's selection speed: for each motor pole count and belt section that DriveInfo
     ''' allows, the smallest motor for the fan, and of the section's standard pulleys the pair nearest the speed
-    ''' ratio; the standard belt nearest the length at DriveInfo.Distance (mm) and enough belts for the motor's
-    ''' rating. The nearest to the fan speed, then the fewest belts, comes first and is the active drive.
+    ''' ratio (the smallest of equally near pairs); the standard belt nearest the length at DriveInfo.Distance (mm)
+    ''' and enough belts for the motor's rating. The nearest to the fan speed, then the fewest belts, comes first
+    ''' and is the active drive.
     ''' </summary>
     Public Function SelectDrives(Fan As GarverelFan, DriveInfo As DriveInformation, Connection As OleDbConnection) As Drives
         Dim Found As New List(Of Drive)
@@ -147,7 +148,7 @@ Public Class DataLayer
             Dim Motor As GarverelMotor = FindMotors(Fan, Connection, Pole.Item1, Nothing).FirstOrDefault
             If Motor Is Nothing Then Continue For
             For Each Section In Sections.Where(Function(S) S.Item2)
-                Dim Pulleys() As Double = Query(Connection, "SELECT fPitchDiameter FROM tPulleys WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fPitchDiameter)).ToArray
+                Dim Pulleys() As Double = Query(Connection, "SELECT fPitchDiameter FROM tPulleys WHERE fSection = ? ORDER BY fPitchDiameter", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fPitchDiameter)).ToArray
                 Dim Belts() As Double = Query(Connection, "SELECT fLength FROM tBelts WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fLength)).ToArray
                 Dim Rating As DataRow = Query(Connection, "SELECT fMaxTension, fMassPerMetre FROM tBeltSections WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).FirstOrDefault
                 If Pulleys.Length = 0 OrElse Belts.Length = 0 OrElse Rating Is Nothing Then Continue For
@@ -156,7 +157,7 @@ Public Class DataLayer
                 For Each MotorPulley As Double In Pulleys
                     Dim FanPulley As Double = Nearest(Pulleys, MotorPulley * Drive.RequiredSpeedRatio)
                     Dim Deviation As Double = 100 * (Motor.RatedSpeed * MotorPulley / FanPulley - Fan.SelectionSpeed) / Fan.SelectionSpeed
-                    If Math.Abs(Deviation) < Math.Abs(Drive.Deviation) Then
+                    If Math.Abs(Deviation) < Math.Abs(Drive.Deviation) - 0.001 Then
                         Drive.MotorPulleySize = CSng(MotorPulley)
                         Drive.FanPulleySize = CSng(FanPulley)
                         Drive.Deviation = CSng(Deviation)

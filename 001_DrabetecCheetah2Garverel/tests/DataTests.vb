@@ -70,25 +70,38 @@ Public Class DataTests
         Assert.Equal(Count, Limits.Rows.Count)
     End Sub
 
+    Private Shared Function BeltDrivenFan(Plugin As SimpleSelection) As GarverelFan
+        Dim Info As New GarverelSelectionInformation With {.Volume = 1.0, .Pressure = 500, .DriveType = Constants.DriveType.belt}
+        Return Plugin.Selection(New List(Of String) From {"CBD"}, Info, DataFile).Cast(Of GarverelFan).First(Function(F) F.SKU = "CBD-500-4")
+    End Function
+
     <Fact>
     Public Sub SelectDrivesFindsBeltDrivesForTheFanSpeed()
         Dim Plugin As New SimpleSelection
-        Dim Info As New GarverelSelectionInformation With {.Volume = 1.0, .Pressure = 500}
-        Dim Fan As GarverelFan = Plugin.Selection(New List(Of String) From {"CBD"}, Info).Cast(Of GarverelFan).First(Function(F) F.SKU = "CBD-400-4")
+        Dim Fan As GarverelFan = BeltDrivenFan(Plugin)
 
-        Dim Drives As Drives = Plugin.SelectDrives(Fan, New DriveInformation With {.Distance = 500, .SPA = True, .SPB = True, .Pole4 = True, .Pole2 = True})
+        Dim Drives As Drives = Plugin.SelectDrives(Fan, New DriveInformation With {.Distance = 500, .SPA = True, .SPB = True, .Pole4 = True, .Pole2 = True}, DataFile)
 
         Assert.Equal(4, Drives.Count)
         Dim Active As Drive = Drives.ActiveDrive
         Assert.Same(Drives(0), Active)
         Assert.True(Math.Abs(Active.Deviation) <= Drives.items.Min(Function(D) Math.Abs(D.Deviation)))
         Assert.Equal(Fan.SelectionSpeed * (1 + Active.Deviation / 100), Active.ActualFanSpeed, 0)
-        Assert.Equal(Active.MotorSpeed / Active.ActualSpeedRatio, Active.ActualFanSpeed, 2)
-        Assert.True(Active.NumberBelts >= 1 AndAlso Active.NumberBelts * Active.BeltPower >= Active.MotorKW)
-        Assert.True(Math.Abs(Active.ActualCentres - 500) < 200)
+        Assert.All(Drives.items, Sub(D)
+                                     Assert.Equal(D.MotorSpeed * D.MotorPulleySize / D.FanPulleySize, D.ActualFanSpeed, 2)
+                                     Assert.InRange(D.ActualFanSpeed, 0.95 * Fan.SelectionSpeed, 1.05 * Fan.SelectionSpeed)
+                                     Assert.InRange(D.MotorKW, D.BeltPower * (D.NumberBelts - 1), D.BeltPower * D.NumberBelts)
+                                 End Sub)
+        Assert.InRange(Active.ActualCentres, 400, 600)
+    End Sub
 
-        Dim None As Drives = Plugin.SelectDrives(Fan, New DriveInformation With {.Distance = 500}, DataFile)
+    <Fact>
+    Public Sub SelectDrivesWithNoSectionAllowedFindsNone()
+        Dim Plugin As New SimpleSelection
+        Dim None As Drives = Plugin.SelectDrives(BeltDrivenFan(Plugin), New DriveInformation With {.Distance = 500, .Pole4 = True}, DataFile)
+
         Assert.Equal(0, None.Count)
+        Assert.Null(None.ActiveDrive)
         Assert.Equal("No Drive Found", None.RejectionString)
     End Sub
 End Class
