@@ -143,19 +143,22 @@ Public Class DataLayer
     Public Function SelectDrives(Fan As GarverelFan, DriveInfo As DriveInformation, Connection As OleDbConnection) As Drives
         Dim Found As New List(Of Drive)
         Dim Poles = {(2, DriveInfo.Pole2), (4, DriveInfo.Pole4), (6, DriveInfo.Pole6), (8, DriveInfo.Pole8)}
-        Dim Sections = {("SPZ", DriveInfo.SPZ), ("SPA", DriveInfo.SPA), ("SPB", DriveInfo.SPB), ("SPC", DriveInfo.SPC)}
+        ' Each allowed section's standard pulleys and belts and its belt rating, read once for every pole count.
+        Dim Sections As New List(Of (Name As String, Pulleys As Double(), Belts As Double(), Rating As DataRow))
+        For Each Section In {("SPZ", DriveInfo.SPZ), ("SPA", DriveInfo.SPA), ("SPB", DriveInfo.SPB), ("SPC", DriveInfo.SPC)}.Where(Function(S) S.Item2)
+            Dim Pulleys() As Double = Query(Connection, "SELECT fPitchDiameter FROM tPulleys WHERE fSection = ? ORDER BY fPitchDiameter", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fPitchDiameter)).ToArray
+            Dim Belts() As Double = Query(Connection, "SELECT fLength FROM tBelts WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fLength)).ToArray
+            Dim Rating As DataRow = Query(Connection, "SELECT fMaxTension, fMassPerMetre FROM tBeltSections WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).FirstOrDefault
+            If Pulleys.Length > 0 AndAlso Belts.Length > 0 AndAlso Rating IsNot Nothing Then Sections.Add((Section.Item1, Pulleys, Belts, Rating))
+        Next
         For Each Pole In Poles.Where(Function(P) P.Item2)
             Dim Motor As GarverelMotor = FindMotors(Fan, Connection, Pole.Item1, Nothing).FirstOrDefault
             If Motor Is Nothing Then Continue For
-            For Each Section In Sections.Where(Function(S) S.Item2)
-                Dim Pulleys() As Double = Query(Connection, "SELECT fPitchDiameter FROM tPulleys WHERE fSection = ? ORDER BY fPitchDiameter", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fPitchDiameter)).ToArray
-                Dim Belts() As Double = Query(Connection, "SELECT fLength FROM tBelts WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).Select(Function(Row) CDbl(Row!fLength)).ToArray
-                Dim Rating As DataRow = Query(Connection, "SELECT fMaxTension, fMassPerMetre FROM tBeltSections WHERE fSection = ?", Section.Item1).Rows.Cast(Of DataRow).FirstOrDefault
-                If Pulleys.Length = 0 OrElse Belts.Length = 0 OrElse Rating Is Nothing Then Continue For
-                Dim Drive As New Drive With {.Motor = Motor, .MotorPoles = Pole.Item1, .PulleyType = Section.Item1, .FanSpeed = CSng(Fan.SelectionSpeed),
+            For Each Section In Sections
+                Dim Drive As New Drive With {.Motor = Motor, .MotorPoles = Pole.Item1, .PulleyType = Section.Name, .FanSpeed = CSng(Fan.SelectionSpeed),
                                              .RequiredSpeedRatio = CSng(Motor.RatedSpeed / Fan.SelectionSpeed), .Deviation = Single.MaxValue}
-                For Each MotorPulley As Double In Pulleys
-                    Dim FanPulley As Double = Nearest(Pulleys, MotorPulley * Drive.RequiredSpeedRatio)
+                For Each MotorPulley As Double In Section.Pulleys
+                    Dim FanPulley As Double = Nearest(Section.Pulleys, MotorPulley * Drive.RequiredSpeedRatio)
                     Dim Deviation As Double = 100 * (Motor.RatedSpeed * MotorPulley / FanPulley - Fan.SelectionSpeed) / Fan.SelectionSpeed
                     If Math.Abs(Deviation) < Math.Abs(Drive.Deviation) - 0.001 Then
                         Drive.MotorPulleySize = CSng(MotorPulley)
@@ -168,12 +171,12 @@ Public Class DataLayer
                 Drive.ActualFanSpeed = CSng(Motor.RatedSpeed / Drive.ActualSpeedRatio)
                 Drive.TheoCentres = CSng(C)
                 Drive.TheoBeltLength = CSng(2 * C + Math.PI * (D + M) / 2 + (D - M) ^ 2 / (4 * C))
-                Drive.BeltLength = CSng(Nearest(Belts, Drive.TheoBeltLength))
+                Drive.BeltLength = CSng(Nearest(Section.Belts, Drive.TheoBeltLength))
                 Dim B As Double = 2 * Drive.BeltLength - Math.PI * (D + M)
                 Drive.ActualCentres = CSng((B + Math.Sqrt(B * B - 8 * (D - M) ^ 2)) / 8)
                 Drive.ArcOfContact = CSng(180 - 57 * (D - M) / Drive.ActualCentres)
                 Drive.BeltSpeed = CSng(Math.PI * M * Motor.RatedSpeed / 60000)
-                Drive.BeltPower = CSng((CDbl(Rating!fMaxTension) - CDbl(Rating!fMassPerMetre) * Drive.BeltSpeed ^ 2) * Drive.BeltSpeed / 1000)
+                Drive.BeltPower = CSng((CDbl(Section.Rating!fMaxTension) - CDbl(Section.Rating!fMassPerMetre) * Drive.BeltSpeed ^ 2) * Drive.BeltSpeed / 1000)
                 Drive.TheoNumberBelts = CSng(Motor.RatedPower / Drive.BeltPower)
                 Drive.NumberBelts = CSng(Math.Ceiling(Drive.TheoNumberBelts))
                 Found.Add(Drive)

@@ -7,6 +7,12 @@ Public Class SelectionTests
         Return New GarverelSelectionInformation With {.Volume = Volume, .Pressure = Pressure}
     End Function
 
+    ''' <summary>The duty on the CBD group's 4-pole fans with the brand's motors, as Selection.GetData takes it.</summary>
+    Private Shared Function GroupDuty(Volume As Double, Pressure As Double, Brand As String) As GarverelSelectionInformation
+        Return New GarverelSelectionInformation With {.Volume = Volume, .Pressure = Pressure, .FanGroups = New ArrayList From {"CBD"},
+                                                      .MotorPoles = "4", .MotorBrand = Brand, .MinStyle = "A", .MinClass = "I"}
+    End Function
+
     <Fact>
     Public Sub SelectionReturnsFansThatMeetTheDutyAndRecordsEveryCandidate()
         Dim Plugin As New SimpleSelection
@@ -63,14 +69,8 @@ Public Class SelectionTests
         Dim Selection As New Selection
         Dim Completed As Integer = -1
         AddHandler Selection.OnFanSelectionComplete, Sub(Count) Completed = Count
-        Dim Info As GarverelSelectionInformation = Duty(1.0, 500)
-        Info.FanGroups = New ArrayList From {"CBD"}
-        Info.MotorPoles = "4"
-        Info.MotorBrand = "Generic"
-        Info.MinStyle = "A"
-        Info.MinClass = "I"
 
-        Dim First As GarverelFan = Selection.GetData(Info)
+        Dim First As GarverelFan = Selection.GetData(GroupDuty(1.0, 500, "Generic"))
 
         Assert.Equal(3, Completed)
         Assert.Equal("CBD-315-4", First.SKU)
@@ -78,21 +78,15 @@ Public Class SelectionTests
 
     ''' <summary>Each rejection of FinaliseFan and of the aerodynamic selection, through Selection.GetData.</summary>
     <Theory>
-    <InlineData("CBD", 1.0, 500, "Nowhere", "7000 - No Motor Found")>
-    <InlineData("CBD", 1.42, 1008, "Generic", "2000 - No Suitable Class Found For Operating Speed (2702)")>
-    <InlineData("CBD", 0.2, 1000, "Generic", "1100 - Fan Stalls At Duty")>
-    Public Sub RejectedFansCarryTheirReason(Group As String, Volume As Double, Pressure As Double, Brand As String, Reason As String)
+    <InlineData(1.0, 500, "Nowhere", "7000 - No Motor Found")>
+    <InlineData(1.42, 1008, "Generic", "2000 - No Suitable Class Found For Operating Speed (2702)")>
+    <InlineData(0.2, 1000, "Generic", "1100 - Fan Stalls At Duty")>
+    Public Sub RejectedFansCarryTheirReason(Volume As Double, Pressure As Double, Brand As String, Reason As String)
         Dim Selection As New Selection
         Dim Rejections As New List(Of GarverelFan)
         AddHandler Selection.OnFanUnSelected, Sub(Fan As GarverelFan, ByRef Cancel As Boolean) Rejections.Add(Fan)
-        Dim Info As GarverelSelectionInformation = Duty(Volume, Pressure)
-        Info.FanGroups = New ArrayList From {Group}
-        Info.MotorPoles = "4"
-        Info.MotorBrand = Brand
-        Info.MinStyle = "A"
-        Info.MinClass = "I"
 
-        Selection.GetData(Info)
+        Selection.GetData(GroupDuty(Volume, Pressure, Brand))
 
         Assert.Contains(Rejections, Function(Fan) Fan.SKU = "CBD-315-4" AndAlso Fan.RejectionText.StartsWith(Reason))
     End Sub

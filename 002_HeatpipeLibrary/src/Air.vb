@@ -22,7 +22,7 @@ Public Class Air
     End Function
 
     Private Function Enthalpy(ByVal Dry_Bulb As Double, ByVal W As Double) As Double
-        Return 1006 * Dry_Bulb + W * (2501000 + 1860 * Dry_Bulb)
+        Return 1000 * New Psychrometric().Enthalpy(Dry_Bulb, W)
     End Function
 
     ''' <summary>
