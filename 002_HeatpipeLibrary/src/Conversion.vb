@@ -13,7 +13,7 @@ Public Class Conversion
     ''' <param name="ls">L/s Value</param>
     ''' <returns>Converted Value</returns>
     Public Function gpm(ByVal ls As Double) As Double
-        Return ls * 0.07577
+        Return ls / 0.07577
     End Function
 
     ''' <summary>
@@ -22,7 +22,7 @@ Public Class Conversion
     ''' <param name="gpm">GPM Value</param>
     ''' <returns>Converted Value</returns>
     Public Function ls(ByVal gpm As Double) As Double
-        Return gpm / 0.07577
+        Return gpm * 0.07577
     End Function
 
     ''' <summary>

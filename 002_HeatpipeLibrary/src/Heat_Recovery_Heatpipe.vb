@@ -2467,7 +2467,7 @@ Public Class Heat_Recovery_Heatpipe
         _Refrig = Globel.Refrig
 
 
-        _Tube = Globel.Tubes
+        _Tube = Globel.TubeWeight
 
 
         'This code checks if authentication access has been given. If not the following variables are reset to 0

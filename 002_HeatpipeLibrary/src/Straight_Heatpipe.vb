@@ -24,6 +24,7 @@ Public Class Straight_Heatpipe
         Dim NTR As Integer = Tubes_High
         Dim NRO As Integer = No_Of_Rows
         Dim NPPI As Integer = Fins_Per_Inch
+        Me.Casing_Mat = Casing_Material
         Dim FMAT As CasingMat = Casing_Mat
         Dim DEPTH As Integer = Depth_HP
         Finnedwidth = CType(Width * 2, Long)

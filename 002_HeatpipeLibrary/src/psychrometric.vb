@@ -195,7 +195,7 @@ Public Class Psychrometric
     Public Function Density(ByVal DB As Double, ByVal HR As Double, ByVal Press As Double) As Double
         ' Density in kg/m3
         Dim mu As Double
-        mu = Specific_Volume(DB, HR, BP)
+        mu = Specific_Volume(DB, HR, Press)
         Density = Density(mu)
     End Function
     Private Function Density(ByVal mu As Double) As Double

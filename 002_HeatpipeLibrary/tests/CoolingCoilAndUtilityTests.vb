@@ -60,6 +60,7 @@ Public Class CoolingCoilAndUtilityTests
         Assert.InRange(ps.Enthalpy(20, w), 38.4, 38.7)
         Assert.InRange(wb, 13.6, 13.9)
         Assert.InRange(ps.DewPointTemperature(20, 50), 9.1, 9.4)
+        Assert.Equal(0.9, ps.Density(30, 0.0133, 80), 3)
 
         ' Air works in Pa and J/kg and must agree with the chart above.
         Dim a As New Air, p = 101325.0
@@ -74,6 +75,8 @@ Public Class CoolingCoilAndUtilityTests
         Dim c As New Conversion
         Assert.Equal(100, c.Celcius(212))
         Assert.Equal(2119, c.cfm(1))
+        Assert.Equal(13.2, c.gpm(1), 1)
+        Assert.Equal(1, c.ls(13.2), 3)
         Assert.Equal(50, c.Round_10(41))
         Assert.Equal(200, c.Round_100(101))
     End Sub

@@ -58,7 +58,7 @@ Public Class HeatRecoveryTests
 
         h.Costing(CasingMat.Mild_Steel, DrainpanType.None, Eliminators.No)
         Assert.True(hp.Ex_Works_Price > 0)
-        Assert.True(h.Var5 > 0)
+        Assert.True(h.Var5 > 0 AndAlso h.Var6 > 0)
         h.Payback_Calculation(If(cooling, Country.UAE_Dubai, Country.United_Kingdom_London), 0.1, 4000)
         hp.BinData()
         Assert.True(hp.Bin_Data.Total_Energy_Saving > 0)

@@ -106,6 +106,11 @@ Public Class HorseshoeTests
         s.Costing(CasingMat.Stainless_304, DrainpanType.None, OrientationType.Horizontal, Eliminators.No)
         Assert.True(h.Ex_Works_Price_UK < price)
         Assert.NotEqual(sheet, h.Var6)
+        ' The casing material given is the one priced.
+        s.Costing(CasingMat.Galvanised, DrainpanType.None, OrientationType.Horizontal, Eliminators.No)
+        sheet = h.Var6
+        s.Costing(CasingMat.Stainless_316, DrainpanType.None, OrientationType.Horizontal, Eliminators.No)
+        Assert.True(h.Var6 > sheet)
     End Sub
 
     <Theory>
