@@ -1948,7 +1948,6 @@ Public Class Heat_Recovery_Heatpipe
         Dim solderingCost As Double = 0.0#
         Dim sheetMetalCost As Double = 0.0#
         Dim eliminatorCost As Double = 0.0#
-        Dim eliminatorPrice As Double = CV8
         Dim endplate As Double = 0.0# 'end plate
         Dim sideplate As Double = 0.0# 'side plate
         Dim cspplate As Double = 0.0#
@@ -1959,10 +1958,10 @@ Public Class Heat_Recovery_Heatpipe
         Dim mNoOfTubesHigh As Integer = Tubes_High
         Dim mNoOfRows As Integer = No_Of_Rows
         Dim mFPI As Integer = Fins_Per_Inch
-        Dim mDepth As Integer = Depth_HP
         Me.Casing_Mat = Casing_Material
         Me.OptEliminators = OptEliminators
         Me.Drainpan_Type = DrainpanType
+        Dim mDepth As Integer = Depth_HP
         ' CV5 and CV28 are not assigned in this method. Connection pipe charges, marginFactor and
         ' the CV28 divisor use whatever those hold; at their default of 0 the first two are zero.
         mCV20 = 18.5 ' Cost of R22
@@ -1973,6 +1972,7 @@ Public Class Heat_Recovery_Heatpipe
         CV6 = 2
         CV7 = 0.23
         CV8 = 9.76  ' Price of eliminators 3" / 4" 
+        Dim eliminatorPrice As Double = CV8
         CV9 = 0.4
         CV10 = 29.78
         CV11 = 1

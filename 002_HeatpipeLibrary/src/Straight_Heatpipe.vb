@@ -26,7 +26,6 @@ Public Class Straight_Heatpipe
         Dim NPPI As Integer = Fins_Per_Inch
         Me.Casing_Mat = Casing_Material
         Dim FMAT As CasingMat = Casing_Mat
-        Dim DEPTH As Integer = Depth_HP
         Finnedwidth = CType(Width * 2, Long)
         FC = mobjCosting.Fin_Costing(NPPI, NRO, NTR, Finnedwidth, Fin_Material)
         TS = mobjCosting.Tube_Costing(Finnedwidth, NRO, NTR)
@@ -41,6 +40,7 @@ Public Class Straight_Heatpipe
         End If
         Me.OptEliminators = OptEliminators
         Me.Drainpan_Type = DrainpanType
+        Dim DEPTH As Integer = Depth_HP
         If Me.OptEliminators = Eliminators.Yes Then
             TCO = mobjCosting.Eliminator_Costing(Width, NTR, Tube_Pitch)
         Else

@@ -57,6 +57,9 @@ Public Class HeatRecoveryTests
         Assert.True(hp.Weight > 0)
 
         h.Costing(CasingMat.Mild_Steel, DrainpanType.None, Eliminators.No)
+        Dim price = hp.Ex_Works_Price
+        h.Costing(CasingMat.Mild_Steel, DrainpanType.None, Eliminators.No)
+        Assert.Equal(price, hp.Ex_Works_Price)
         Assert.True(hp.Ex_Works_Price > 0)
         Assert.True(h.Var5 > 0 AndAlso h.Var6 > 0)
         h.Payback_Calculation(If(cooling, Country.UAE_Dubai, Country.United_Kingdom_London), 0.1, 4000)

@@ -102,6 +102,8 @@ Public Class HorseshoeTests
         Assert.Empty(s.Error_List)
         s.Costing(CasingMat.Stainless_304, DrainpanType.Sloping_Drainpan_Stainless_Sheet, OrientationType.Horizontal, Eliminators.Yes)
         Dim price = h.Ex_Works_Price_UK, sheet = h.Var6
+        s.Costing(CasingMat.Stainless_304, DrainpanType.Sloping_Drainpan_Stainless_Sheet, OrientationType.Horizontal, Eliminators.Yes)
+        Assert.Equal(sheet, h.Var6)
         Assert.Equal(185 + 180, CType(h, Straight_Heatpipe).Depth_HP)
         s.Costing(CasingMat.Stainless_304, DrainpanType.None, OrientationType.Horizontal, Eliminators.No)
         Assert.True(h.Ex_Works_Price_UK < price)
