@@ -110,6 +110,7 @@ Public Class GarverelFan
                 ' A Nothing string compares equal to "" in VB, so an unset style or class
                 ' counts as empty.
                 If Not FanStyle = "" Or Not FanClass = "" Then
+                    FullDescription = Description
                     If Not FanStyle = "" Then
                         FullDescription = Description & "/" & FanStyle
 
@@ -121,7 +122,7 @@ Public Class GarverelFan
                     End If
                     If Not FanClass = "" Then
                         ' The class is not repeated when the style text already contains it.
-                        If Not FanStyle.Contains(FanClass) Then FullDescription = FullDescription & " (" & FanClass & ")"
+                        If InStr(FanStyle, FanClass) = 0 Then FullDescription = FullDescription & " (" & FanClass & ")"
                     End If
                 Else
                     FullDescription = Description

@@ -19,6 +19,8 @@ Public Class FanTests
         Assert.Equal("CBD 400/BX", Centrifugal.FullDescription)
         Centrifugal.SelectionInformation.DriveType = Constants.DriveType.belt
         Assert.Equal("CBD400B", Centrifugal.PriceIndex)
+        Centrifugal.FanStyle = Nothing
+        Assert.Equal("CBD 400 (B)", Centrifugal.FullDescription)
 
         Assert.Equal({"L", "M", "H", "X", ""}, {Constants.BearingLoad.Low, Constants.BearingLoad.Medium, Constants.BearingLoad.High, Constants.BearingLoad.Extended, CType(-1, Constants.BearingLoad)}.Select(AddressOf SelectionTools.BearingLoadToShortString))
     End Sub
