@@ -1149,7 +1149,7 @@
     ''' <summary>
     ''' Searches rows and fin density until the dry effectiveness beats the design value, then
     ''' checks for a wet coil and builds the code, air pressure drop and connections. Rows go 1, 2,
-    ''' 3, 4, then 6, 8 up to 16. At 16 rows in Dry_Bulb mode it sets CalculationEndFlag and stops.
+    ''' 3, 4, then 6, 8 up to 16. At 16 rows it sets CalculationEndFlag and stops.
     ''' </summary>
     Friend Sub Coil_Sizing_Routine()
         Dim Air As New Air
@@ -1341,7 +1341,7 @@
             If CircuitType = "D" Then
                 NoCircuits = TubesHigh * 2
             End If
-            TubeVelocity = Me.AirVol / (NoCircuits * Me.TubeXSA * 1000)
+            TubeVelocity = Me.Fluid_Flow_Rate / (NoCircuits * Me.TubeXSA * 1000)
             ' EFFactual is still 0 here, so unless EFFdesign is negative the test at Line54 sends
             ' control on to Line53.
             GoTo Line54
@@ -1367,6 +1367,8 @@ Line53:
 
             If Me.NoRows = 16 And Me.AirSelectionMode = SelectionMode_Air.Duty Then
                 AirOnDewpoint = Air.t_dew_point(Me.BarometricPressure * 1000, AirOnDB, AirOnWB)
+                Me.CalculationEndFlag = True
+                Exit Sub
             End If
 
             'Increase NoRows
@@ -1495,7 +1497,7 @@ Line54:
             Tsurfl = FluidTempOn + 0.1
 
             'lowest temp of the airtemp its >= moisture removal
-            Do While AirOffDB - Tsurfl > (Tsurfl - FluidTempOn) * AirSide_Ro / (FinResistance + WaterSide_Ri)
+            Do While AirOffDB - Tsurfl > (Tsurfl - FluidTempOn) * AirSide_Ro / (FinResistance + If(Coil_Type = CoilType.Water, WaterSide_Ri, RefrigSide_Ri))
                 Tsurfl = Tsurfl + 0.2
             Loop
 
@@ -1643,8 +1645,8 @@ Line54:
 
         Else
 
-            ' If NoSetConnections is 0, a positive duty divides to infinity and the largest size
-            ' is picked.
+            ' A refrigerant coil has one set of connections.
+            NoSetConnections = 1
             If Duty / NoSetConnections <= 4 Then
                 OutletConnectionSize = "5/8 inch"
             End If
@@ -2100,7 +2102,7 @@ Line54:
                 'join less than 1.75
                 Do While Hjoin >= 1.75
                     NoSetConnections = NoSetConnections + 1
-                    Hjoin = Hjoin / NoSetConnections
+                    Hjoin = Hjoin * (NoSetConnections - 1) / NoSetConnections
                 Loop
                 PipeSizeIndex = 6
             End If
@@ -2108,7 +2110,8 @@ Line54:
         End If
 
         If ConnectionSizeSelect = PerformanceSetting.Fixed Then
-
+            ' A fixed size is one set of connections.
+            NoSetConnections = 1
             If Me.ConnectionSize = ConnSize._15mm Then
                 ' Sizes of 1 inch and below are all treated as the 1 inch header.
                 PipeSizeIndex = 1
@@ -2141,7 +2144,7 @@ Line54:
                 PipeSizeIndex = 6
             End If
 
-            Hjoin = Me.AirVol / NoSections / 1000
+            Hjoin = Me.Fluid_Flow_Rate / NoSections / 1000
             Hjoin = Hjoin / (0.785 * (Dh(PipeSizeIndex) * 0.0254) ^ 2)
             Hjoin = Hjoin / NoSetConnections
         End If
@@ -2667,7 +2670,7 @@ Line54:
             Else
                 Dim RefMFR As Double
                 RefMFR = Duty * 1000 / (Ref.RefrigLatentHeat * 1000)
-                Me.Fluid_Flow_Rate = RefMFR
+                Me.Fluid_Flow_Rate = RefMFR / FluidDensity * 1000
             End If
         End If
 
@@ -2897,7 +2900,7 @@ Line54:
         Dim Jx, Kx, mx, nx, n1x As Double
 
         If Not Me.FinDensity = 0 Then 'fins installed
-            If Me.Fin_Material = FinMat_CC.Aluminium_015_Louvre Or Me.Fin_Material = FinMat_CC.Aluminium_025_Louvre Or Me.Fin_Material = FinMat_CC.Aluminium_Vinyl_Coated_015_louvre Or Me.Fin_Material = FinMat_CC.Copper_015_Louvre Or Me.Fin_Material = FinMat_CC.Aluminium_025_Louvre Then   'louvre
+            If Me.Fin_Material = FinMat_CC.Aluminium_015_Louvre Or Me.Fin_Material = FinMat_CC.Aluminium_025_Louvre Or Me.Fin_Material = FinMat_CC.Aluminium_Vinyl_Coated_015_louvre Or Me.Fin_Material = FinMat_CC.Copper_015_Louvre Or Me.Fin_Material = FinMat_CC.Copper_025_Louvre Then   'louvre
                 'these are the factors to calculate the air pressure drop on a dry surface as derived from the Heapipe tech 25-6
                 Jx = 0.67 * 10
                 Kx = -0.36

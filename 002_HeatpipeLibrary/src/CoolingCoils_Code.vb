@@ -36,7 +36,8 @@ Public Class GeneralCosting
     ''' <summary>
     ''' Fin height grows by 1.0826771653543308 per row, rounded to 2 places, and is multiplied by
     ''' tubes high and by 2.54 twice. Example, 4 rows, 10 high, aluminium at 10 FPI: 4.33, then
-    ''' 279.35, then x0.014 = 3.911, then x2.7 = 10.56, then x18.61 = 196.51.
+    ''' 279.35, then x0.014 = 3.911, then x2.7 = 10.56 a fin. 1000 wide: x1000 x10 / 1000 = 105.6,
+    ''' then x18.61 = 1965.14.
     ''' </summary>
     Friend Overridable Function Fin_Costing(ByVal FPI As Integer, ByVal Rows As Integer, ByVal TubesHigh As Integer, ByVal Width As Double, ByVal FinMat As FinMat) As Double
 
@@ -99,7 +100,7 @@ Public Class GeneralCosting
                 mCPK = 22.61
         End Select
 
-        Fin_Costing = mFd * mCPK
+        Fin_Costing = mW * mCPK
 
     End Function
 

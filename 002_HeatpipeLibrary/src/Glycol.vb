@@ -78,29 +78,29 @@ Friend Class Glycol
                 ' Straight-line blend between the curves at the band's two ends. T = -7.5 gives
                 ' the midpoint of F1 and F2.
                 vscity = F1 + (F2 - F1) * (T + 10) / 5
-            Case -4.999 To 0
+            Case -5 To 0
                 ' Each band's F1 repeats the previous band's F2, so the result is continuous at
                 ' the 5-degree steps.
                 F1 = 0.0037 * G ^ 2 - 0.0473 * G + 3.1025
                 F2 = 0.0023 * G ^ 2 + 0.0116 * G + 1.78
                 vscity = F1 + (F2 - F1) * (T + 5) / 5
-            Case 0.001 To 5
+            Case 0 To 5
                 F1 = 0.0023 * G ^ 2 + 0.0116 * G + 1.78
                 F2 = 0.0018 * G ^ 2 + 0.0118 * G + 1.5207
                 vscity = F1 + (F2 - F1) * T / 5
-            Case 5.001 To 10
+            Case 5 To 10
                 F1 = 0.0018 * G ^ 2 + 0.0118 * G + 1.5207
                 F2 = 0.0014 * G ^ 2 + 0.0125 * G + 1.3125
                 vscity = F1 + (F2 - F1) * (T - 5) / 5
-            Case 10.001 To 15
+            Case 10 To 15
                 F1 = 0.0014 * G ^ 2 + 0.0125 * G + 1.3125
                 F2 = 0.0011 * G ^ 2 + 0.0126 * G + 1.1429
                 vscity = F1 + (F2 - F1) * (T - 10) / 5
-            Case 15.001 To 20
+            Case 15 To 20
                 F1 = 0.0011 * G ^ 2 + 0.0126 * G + 1.1429
                 F2 = 0.0009 * G ^ 2 + 0.0122 * G + 1.0093
                 vscity = F1 + (F2 - F1) * (T - 15) / 5
-            Case 20.001 To 25
+            Case 20 To 25
                 F1 = 0.0009 * G ^ 2 + 0.0122 * G + 1.0093
                 F2 = 0.0008 * G ^ 2 + 0.012 * G + 0.8918
                 vscity = F1 + (F2 - F1) * (T - 20) / 5
@@ -172,27 +172,27 @@ Friend Class Glycol
                 F1 = 0.0006 * G ^ 2 + 1.1015 * G - 21.67
                 F2 = 0.0103 * G ^ 2 - 0.0475 * G + 1.64
                 vscity = F1 + (F2 - F1) * (T + 10) / 5
-            Case -4.999 To 0
+            Case -5 To 0
                 F1 = 0.0103 * G ^ 2 - 0.0475 * G + 1.64
                 F2 = 0.0083 * G ^ 2 - 0.0987 * G + 2.778
                 vscity = F1 + (F2 - F1) * (T + 5) / 5
-            Case 0.001 To 5
+            Case 0 To 5
                 F1 = 0.0083 * G ^ 2 - 0.0987 * G + 2.778
                 F2 = 0.0053 * G ^ 2 - 0.0195 * G + 1.6461
                 vscity = F1 + (F2 - F1) * T / 5
-            Case 5.001 To 10
+            Case 5 To 10
                 F1 = 0.0053 * G ^ 2 - 0.0195 * G + 1.6461
                 F2 = 0.0038 * G ^ 2 - 0.0075 * G + 1.4054
                 vscity = F1 + (F2 - F1) * (T - 5) / 5
-            Case 10.001 To 15
+            Case 10 To 15
                 F1 = 0.0038 * G ^ 2 - 0.0075 * G + 1.4054
                 F2 = 0.0028 * G ^ 2 - 0.0003 * G + 1.2171
                 vscity = F1 + (F2 - F1) * (T - 10) / 5
-            Case 15.001 To 20
+            Case 15 To 20
                 F1 = 0.0028 * G ^ 2 - 0.0003 * G + 1.2171
                 F2 = 0.0021 * G ^ 2 + 0.0035 * G + 1.0718
                 vscity = F1 + (F2 - F1) * (T - 15) / 5
-            Case 20.001 To 25
+            Case 20 To 25
                 F1 = 0.0021 * G ^ 2 + 0.0035 * G + 1.0718
                 F2 = 0.0016 * G ^ 2 + 0.0059 * G + 0.9436
                 vscity = F1 + (F2 - F1) * (T - 20) / 5

@@ -962,8 +962,9 @@ Public Class Heat_Recovery_Heatpipe
     ''' sets a 25 % efficiency, while Supply_Off(25.0) sets a 25 degree supply off dry bulb.
     ''' </summary>
     Friend Sub Supply_Off(ByVal Efficiency As Long) Implements Heat_Recovery.Supply_Off
-        ' Stored as a fraction, e.g. 65 becomes 0.65. A Long cannot carry fractional percentages.
-        Heatpipe_Efficiency = Efficiency / 100
+        ' Stored as a percentage, as the other modes report it. A Long cannot carry fractional
+        ' percentages.
+        Heatpipe_Efficiency = Efficiency
 
         OptEfficiency = True  ' defines that the heat Pipe is sized based on efficiency
         mOptSelection = True
@@ -1428,9 +1429,8 @@ Public Class Heat_Recovery_Heatpipe
             ' When the Efficiency is known
         Else
 
-            ' Supply_Off(Long) stored this as a fraction (65 became 0.65). Here it is used as a
-            ' fraction and left unscaled, unlike the percentage written by the other branch.
-            mEff = Heatpipe_Efficiency
+            ' Supply_Off(Long) stored this as a percentage; 65 is used as 0.65.
+            mEff = Heatpipe_Efficiency / 100
 
             TObj_Out_Dry_Bulb_SA = TSA_IN_ST + (mEff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpSupply)
             Supply_Off_Properties.Dry_Bulb = TObj_Out_Dry_Bulb_SA
@@ -2439,23 +2439,23 @@ Public Class Heat_Recovery_Heatpipe
         Me.PackingCost = Math.Round(Var5, 2)
         ' Cost price is block plus accessories plus packing, grossed up by CV28 %. CV28 of 10
         ' divides by 0.9, and 100 would divide by zero.
-        Var4 = Block_Cost + var15 + Var5
+        Dim grossCost As Double = Block_Cost + var15 + Var5
 
-        Var4 = Var4 / (1 - CType(CV28 / 100, Double))
+        grossCost = grossCost / (1 - CType(CV28 / 100, Double))
 
         ' Var11 is replaced by casing weight cost plus drain pan. The prime cost below and the
         ' price call use this value.
         Var11 = completecasingweight + drainpan
 
 
-        Me.CostPrice = Math.Round(Var4, 2)
+        Me.CostPrice = Math.Round(grossCost, 2)
         _PrimeCost = Block_Cost + Var11 + Var7
         Me.TotalCostofHeatPipeAssembly = Math.Round(Var3 + Var2, 2)
         Margin = Convert.ToDouble(_costMultiplier)
 
         ' Ex_Works_Price and Ex_Works_Price_UK share mEX, so this sets both.
         Ex_Works_Price = sc.Ex_Works_Price_UK(Margin, _
-                Var4, Var11, Var7, Fin_Material, Coating, "hphr", False)
+                grossCost, Var11, Var7, Fin_Material, Coating, "hphr", False)
 
         ' An expired licence zeroes the price and adds "0" to the shared error list as the marker.
         If isLicExpired Then
@@ -2669,8 +2669,7 @@ Public Class Heat_Recovery_Heatpipe
     End Property
     Friend ReadOnly Property Var1() As Long
         Get
-            ' Watts / 1000 * hours per year gives energy per year. Var4 is also assigned the cost
-            ' price in Costing, so the value used here depends on which of the two ran last.
+            ' Watts / 1000 * hours per year gives energy per year.
             mAES = CLng(Energy_Saving / 1000 * Var4)
             Return mAES
         End Get

@@ -339,7 +339,7 @@
     Private Sub Air_Off_Heatpipe_WB(ByVal Dry_Bulb As Double, ByVal Wet_Bulb As Double) Implements Horseshoe.Air_Off_Heatpipe_WB
         If Unit_Type = UT.IMP Then
             Dry_Bulb = Myconversion.Celcius(Dry_Bulb)
-
+            Wet_Bulb = Myconversion.Celcius(Wet_Bulb)
         End If
         ' Positon_3 is the air off the cooling coil, which is also the reheat air-on state.
         ' Writing it turns selection mode off.

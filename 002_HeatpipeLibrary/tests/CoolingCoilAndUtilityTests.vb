@@ -27,11 +27,58 @@ Public Class CoolingCoilAndUtilityTests
         Assert.True(r.Duty > 2.0 * 1.21 * 1.02 * (26 - 13))
         Assert.Equal("Unlikely", r.Moisture_Carryover)
         Assert.True(r.Fluid_Pressure_Drop > 0 AndAlso r.Air_Pressure_Drop > 0 AndAlso cc.Weight > 0)
-        If fluid = CoilType.Water Then Assert.Equal(r.Duty / (4.19 * 5), r.Fluid_Flow_Rate, 0.05)
+        If fluid = CoilType.Water Then
+            Assert.Equal(r.Duty / (4.19 * 5), r.Fluid_Flow_Rate, 0.05)
+        Else
+            ' Litres a second of liquid R22 at 1264.6 kg/m3, through one set of connections.
+            Dim ref As New Refrigerant
+            ref.RefrigerantProperties(Ref_Type.R22, 5)
+            Assert.Equal(r.Duty / ref.RefrigLatentHeat / 1264.6 * 1000, r.Fluid_Flow_Rate, 6)
+            Assert.Equal("1 5/8 inch", r.Outlet_Connection_Size)
+        End If
         Assert.True(r.Fluid_Flow_Rate > 0)
 
         c.Costing(CasingMat.Galvanised, DrainpanType.Flat_Drainpan_Galvanised_Sheet, 2, 500, 200, 300, 0, 0, 0, 0)
         Assert.True(cc.Ex_Works_Price_UK > 0)
+    End Sub
+
+    Private Shared Function Sized(fluid As CoilType, wb As Double, off As Double, width As Long, height As Long, volume As Double,
+                                  fin As FinMat_CC, Optional mode As SelectionMode_Air = SelectionMode_Air.Dry_Bulb) As CoolingCoil
+        Dim cc As New Combination_Heatpipe With {.AirSelectionMode = mode}
+        Dim c As Combination = cc
+        c.Air_Off_Heatpipe_Precool(26, wb)
+        c.Air_Off_Cooling_Coill(off)
+        If fluid = CoilType.Water Then c.Fluid_Side_Data(5, 10) Else c.Fluid_Side_Data(5, Tube.Plain_Tube, Ref_Type.R22)
+        c.Cooling_Coil_Properties(width, height, volume, fin, TubeDia.Tube_Dia_12mm)
+        c.go()
+        Return cc.Cooling_Coil_Outputs
+    End Function
+
+    <Fact>
+    Public Sub Cooling_coil_connections_fins_and_limits_follow_the_coil()
+        ' A 600 kW water coil takes as many sets of 3 inch connections as keep each under 1.75 m/s.
+        Dim big = Sized(CoilType.Water, 21, 13, 3000, 2500, 20, FinMat_CC.Aluminium_015_Rippled)
+        Dim oneSet = big.Fluid_Flow_Rate / 1000 / (0.785 * (3 * 0.0254) ^ 2)
+        Assert.Equal(CLng(Math.Floor(oneSet / 1.75)) + 1, big.No_Sets_Connections)
+
+        ' Copper louvre fins take the louvre factors: at equal rows the drops differ by the fin gap.
+        Dim cu = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Copper_025_Louvre)
+        Dim al = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Aluminium_025_Louvre)
+        Assert.Equal(al.No_Of_Rows, cu.No_Of_Rows)
+        Dim gap = Function(fpi As Double) 25.39999 / fpi - 0.25
+        Assert.Equal((gap(cu.Fins_Per_Inch) / gap(al.Fins_Per_Inch)) ^ -1.322, cu.Air_Pressure_Drop / al.Air_Pressure_Drop, 4)
+
+        ' A 5 C evaporator holds its surface above the dew point of air at 26/16.2 through the
+        ' refrigerant-side resistance, so the coil stays dry.
+        Assert.True(String.IsNullOrEmpty(Sized(CoilType.Referigerant, 16.2, 16, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled).Moisture_Carryover))
+
+        ' Air off 0.01 K above the water on is out of reach of 16 rows, in duty mode too.
+        Dim out = Sized(CoilType.Water, 21, 5.01, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled, SelectionMode_Air.Duty)
+        Assert.True(String.IsNullOrEmpty(out.Cooling_Coil_Code))
+
+        ' The fins are priced by their count across the width.
+        Dim gc As New GeneralCosting
+        Assert.Equal(2 * gc.Fin_Costing(10, 4, 10, 500, FinMat.Aluminium), gc.Fin_Costing(10, 4, 10, 1000, FinMat.Aluminium), 9)
     End Sub
 
     <Fact>

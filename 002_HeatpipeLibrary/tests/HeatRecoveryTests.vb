@@ -55,13 +55,17 @@ Public Class HeatRecoveryTests
         Assert.InRange(hp.No_Of_Rows, 1, 11)
         Assert.InRange(hp.Fins_Per_Inch, 6, If(vertical, 12, 14))
         Assert.True(hp.Weight > 0)
+        If efficiency <> 0 Then Assert.Equal(efficiency, hp.Heatpipe_Efficiency, 6)
 
+        ' The running hours an authenticated Payback_Calculation sets outlast a costing.
+        hp.Var4 = 4000.0
         h.Costing(CasingMat.Mild_Steel, DrainpanType.None, Eliminators.No)
         Dim price = hp.Ex_Works_Price
         h.Costing(CasingMat.Mild_Steel, DrainpanType.None, Eliminators.No)
         Assert.Equal(price, hp.Ex_Works_Price)
         Assert.True(hp.Ex_Works_Price > 0)
         Assert.True(h.Var5 > 0 AndAlso h.Var6 > 0)
+        Assert.Equal(4000.0, hp.Var4)
         h.Payback_Calculation(If(cooling, Country.UAE_Dubai, Country.United_Kingdom_London), 0.1, 4000)
         hp.BinData()
         Assert.True(hp.Bin_Data.Total_Energy_Saving > 0)

@@ -56,6 +56,10 @@ Public Class HorseshoeTests
         Assert.Equal((p4.Enthaply - p3.Enthaply) * 1.2 * 2, hs.Re_Heat_Saving, 0)
         Assert.Equal((p2.Enthaply - p3.Enthaply) * 1.2 * 2, h.Duty, 6)
         Assert.True(h.Weight > 0)
+        ' In imperial units both bulbs of the air off the cooling coil are given in °F.
+        h.Unit_Type = UT.IMP
+        hs.Air_Off_Heatpipe_WB(53.6, 52.7)
+        Assert.Equal(11.5, h.Air_On_Heatpipe_Reheat_Properties.Wet_Bulb, 6)
     End Sub
 
     <Fact>
