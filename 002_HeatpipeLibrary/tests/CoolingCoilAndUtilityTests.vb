@@ -7,18 +7,26 @@ Imports Xunit
 ''' </summary>
 Public Class CoolingCoilAndUtilityTests
 
+    ''' <summary>Sizes a coil for air on at 26 C dry bulb, water 5 K warmer off than on or R22 at 5 C.</summary>
+    Private Shared Function Sized(fluid As CoilType, wb As Double, off As Double, width As Long, height As Long, volume As Double,
+                                  fin As FinMat_CC, Optional mode As SelectionMode_Air = SelectionMode_Air.Dry_Bulb,
+                                  Optional waterOn As Double = 5) As Combination_Heatpipe
+        Dim cc As New Combination_Heatpipe With {.AirSelectionMode = mode}
+        Dim c As Combination = cc
+        c.Air_Off_Heatpipe_Precool(26, wb)
+        c.Air_Off_Cooling_Coill(off)
+        If fluid = CoilType.Water Then c.Fluid_Side_Data(waterOn, waterOn + 5) Else c.Fluid_Side_Data(5, Tube.Plain_Tube, Ref_Type.R22)
+        c.Cooling_Coil_Properties(width, height, volume, fin, TubeDia.Tube_Dia_12mm)
+        c.go()
+        Return cc
+    End Function
+
     <Theory>
     <InlineData(CoilType.Water)>
     <InlineData(CoilType.Referigerant)>
     Public Sub Cooling_coil_is_sized_for_the_air_off_the_heat_pipe(fluid As CoilType)
-        Dim cc As New Combination_Heatpipe
+        Dim cc = Sized(fluid, 21, 13, 1000, 1200, 2.0, FinMat_CC.Aluminium_015_Rippled, waterOn:=7)
         Dim c As Combination = cc
-        c.Air_Off_Heatpipe_Precool(26, 21)
-        c.Air_Off_Cooling_Coill(13)
-        If fluid = CoilType.Water Then c.Fluid_Side_Data(7, 12) Else c.Fluid_Side_Data(5, Tube.Plain_Tube, Ref_Type.R22)
-        c.Cooling_Coil_Properties(1000, 1200, 2.0, FinMat_CC.Aluminium_015_Rippled, TubeDia.Tube_Dia_12mm)
-        c.go()
-
         Dim r = cc.Cooling_Coil_Outputs
         Assert.StartsWith(If(fluid = CoilType.Water, "12W", "12D"), r.Cooling_Coil_Code)
         Assert.EndsWith($"{r.Fins_Per_Inch}.{r.No_Of_Rows}-31Tx1200", r.Cooling_Coil_Code)
@@ -42,38 +50,26 @@ Public Class CoolingCoilAndUtilityTests
         Assert.True(cc.Ex_Works_Price_UK > 0)
     End Sub
 
-    Private Shared Function Sized(fluid As CoilType, wb As Double, off As Double, width As Long, height As Long, volume As Double,
-                                  fin As FinMat_CC, Optional mode As SelectionMode_Air = SelectionMode_Air.Dry_Bulb) As CoolingCoil
-        Dim cc As New Combination_Heatpipe With {.AirSelectionMode = mode}
-        Dim c As Combination = cc
-        c.Air_Off_Heatpipe_Precool(26, wb)
-        c.Air_Off_Cooling_Coill(off)
-        If fluid = CoilType.Water Then c.Fluid_Side_Data(5, 10) Else c.Fluid_Side_Data(5, Tube.Plain_Tube, Ref_Type.R22)
-        c.Cooling_Coil_Properties(width, height, volume, fin, TubeDia.Tube_Dia_12mm)
-        c.go()
-        Return cc.Cooling_Coil_Outputs
-    End Function
-
     <Fact>
     Public Sub Cooling_coil_connections_fins_and_limits_follow_the_coil()
         ' A 600 kW water coil takes as many sets of 3 inch connections as keep each under 1.75 m/s.
-        Dim big = Sized(CoilType.Water, 21, 13, 3000, 2500, 20, FinMat_CC.Aluminium_015_Rippled)
+        Dim big = Sized(CoilType.Water, 21, 13, 3000, 2500, 20, FinMat_CC.Aluminium_015_Rippled).Cooling_Coil_Outputs
         Dim oneSet = big.Fluid_Flow_Rate / 1000 / (0.785 * (3 * 0.0254) ^ 2)
         Assert.Equal(CLng(Math.Floor(oneSet / 1.75)) + 1, big.No_Sets_Connections)
 
         ' Copper louvre fins take the louvre factors: at equal rows the drops differ by the fin gap.
-        Dim cu = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Copper_025_Louvre)
-        Dim al = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Aluminium_025_Louvre)
+        Dim cu = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Copper_025_Louvre).Cooling_Coil_Outputs
+        Dim al = Sized(CoilType.Water, 21, 13, 1000, 1200, 2, FinMat_CC.Aluminium_025_Louvre).Cooling_Coil_Outputs
         Assert.Equal(al.No_Of_Rows, cu.No_Of_Rows)
         Dim gap = Function(fpi As Double) 25.39999 / fpi - 0.25
         Assert.Equal((gap(cu.Fins_Per_Inch) / gap(al.Fins_Per_Inch)) ^ -1.322, cu.Air_Pressure_Drop / al.Air_Pressure_Drop, 4)
 
         ' A 5 C evaporator holds its surface above the dew point of air at 26/16.2 through the
         ' refrigerant-side resistance, so the coil stays dry.
-        Assert.True(String.IsNullOrEmpty(Sized(CoilType.Referigerant, 16.2, 16, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled).Moisture_Carryover))
+        Assert.True(String.IsNullOrEmpty(Sized(CoilType.Referigerant, 16.2, 16, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled).Cooling_Coil_Outputs.Moisture_Carryover))
 
         ' Air off 0.01 K above the water on is out of reach of 16 rows, in duty mode too.
-        Dim out = Sized(CoilType.Water, 21, 5.01, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled, SelectionMode_Air.Duty)
+        Dim out = Sized(CoilType.Water, 21, 5.01, 1000, 1200, 2, FinMat_CC.Aluminium_015_Rippled, SelectionMode_Air.Duty).Cooling_Coil_Outputs
         Assert.True(String.IsNullOrEmpty(out.Cooling_Coil_Code))
 
         ' The fins are priced by their count across the width.
