@@ -4,7 +4,7 @@ Public Class SelectionTools
     ''' The result is always in BkW, whatever PowerUnit the fan uses.
     ''' </summary>
     Public Shared Function CalculateDriveLoss(ByVal Fan As GarverelFan, ByVal MatchPole As Integer) As Double
-        Dim FanBkW As Double = Conversion.ChangePowerUnit((CType(Fan, Drabetec.Cheetah2.SelectionData)).SelectionPower, Fan.SelectionInformation.PowerUnit, Constants.PowerUnit.BkW, False)
+        Dim FanBkW As Double = Conversion.ChangePowerUnit(Fan.SelectionPower, Fan.SelectionInformation.PowerUnit, Constants.PowerUnit.BkW, False)
         ' Power points and both loss tables must keep the same length of 21.
         Dim PowerPts() As Double = {0.2, 0.3, 0.45, 0.6, 0.75, 1.5, 2.2, 3, 4.5, 6, 7.5, 15, 22.5, 30, 45, 60, 75, 150, 225, 300, 450}
         Dim LossPts() As Double
