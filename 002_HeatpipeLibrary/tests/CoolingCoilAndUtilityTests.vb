@@ -2,7 +2,7 @@ Imports Heatpipe_Library
 Imports Xunit
 
 ''' <summary>
-''' H5 the cooling coil between the heat-pipe legs, H6 bin savings and H7 the psychrometric and
+''' The cooling coil between the heat-pipe legs, bin savings and the psychrometric and
 ''' unit utilities.
 ''' </summary>
 Public Class CoolingCoilAndUtilityTests

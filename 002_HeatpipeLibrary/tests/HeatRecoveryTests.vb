@@ -3,7 +3,7 @@ Imports Heatpipe_Library
 Imports Xunit
 
 ''' <summary>
-''' H4 heat recovery and H8 the licence. CreateInstance refuses every licence here, so the tests
+''' Heat recovery and the licence. CreateInstance refuses every licence here, so the tests
 ''' begin behind it: the private constructor, then the Dubai application CreateInstance sets.
 ''' </summary>
 Public Class HeatRecoveryTests

@@ -5,7 +5,7 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' H1 to H3: the horseshoe and straight heat pipes around a cooling coil 500 mm deep, 1000 x 1200 mm
+''' The horseshoe and straight heat pipes around a cooling coil 500 mm deep, 1000 x 1200 mm
 ''' at 2 m3/s, air on 30 C dry bulb.
 ''' </summary>
 Public Class HorseshoeTests
