@@ -19,7 +19,7 @@ Imports System.Math
     'Constructor for Constant Efficiency
     Sub New(ByVal Country As Country, ByVal Effectivness As Double, ByVal Dry_Bulb_3 As Double, ByVal Air_Flow_Rate As Double, ByVal Energy_Cost As Double, ByVal ExWorksForign As Double)
 
-        Dim ArrayDB(9) As Double, ArrayHB(9) As Double, BinNo As Double
+        Dim ArrayDB(9) As Double, ArrayHB(9) As Double, Bin_DB As Double
         Dim Modified_DB(9), Q_Before(9), Q_After(9), kWh(9), TotalCost(9) As Double, P_period, kWh_Total, CAsh_Total As Double
 
         ' There is no Case Else. A Country value not listed here runs no loader, and the
@@ -101,18 +101,17 @@ Imports System.Math
         End With
 
         For i = 0 To 9
-            BinNo = 0.0#
-            BinNo = ArrayDB(i)
+            Bin_DB = ArrayDB(i)
             ' This moves the bin temperature toward the reference by the effectiveness fraction.
             ' Example: Effectivness 0.6, reference 22, bin 28 gives 0.6 * (22 - 28) + 28 = 24.4.
-            Modified_DB(i) = Effectivness * (Dry_Bulb_3 - BinNo) + BinNo
+            Modified_DB(i) = Effectivness * (Dry_Bulb_3 - Bin_DB) + Bin_DB
             ' Only bins hotter than the reference yield a saving in this constructor. A bin equal
             ' to the reference counts as zero. With the example, Q_Before = (28 - 24.4) * 1.2 *
             ' Air_Flow_Rate = 4.32 when Air_Flow_Rate is 1.
-            If BinNo <= Dry_Bulb_3 Then
+            If Bin_DB <= Dry_Bulb_3 Then
                 Q_Before(i) = 0.0#
             Else
-                Q_Before(i) = (BinNo - Modified_DB(i)) * 1.2 * Air_Flow_Rate
+                Q_Before(i) = (Bin_DB - Modified_DB(i)) * 1.2 * Air_Flow_Rate
             End If
             ' Q_After always equals Q_Before, so kWh(i) is twice Q_Before before the 4/6 factor.
             ' The net result is 4/3 times Q_Before times hours. Continuing the example with 14
@@ -196,11 +195,11 @@ Imports System.Math
 
         'Initialise the values for calcualtion
         Dim ExtractDB As Double = HP.Extract_On_Properties.Dry_Bulb
-        ' Despite the Cp names, both values are heat capacity rates: mass flow times specific
-        ' heat. The Modified_DB and Qe formulas below rely on them being rates.
-        Dim Cp_Supply_Air As Double = HP.Mass_Flow_Rate_Supply * HP.Air_CP    'Supply Air Stream        '(Outside Properties)
-        Dim Cp_Exhaust_Air As Double = HP.Mass_Flow_Rate_Extract * HP.Air_CP 'For exhaust Air Stream ( Inside Properties)
-        Dim Eff, FlowRate_S_Min, Qe As Double
+        ' Both values are heat capacity rates: mass flow times specific heat.
+        ' The Modified_DB and Qe formulas below rely on them being rates.
+        Dim MCp_Supply_Air As Double = HP.Mass_Flow_Rate_Supply * HP.Air_CP    'Supply Air Stream        '(Outside Properties)
+        Dim MCp_Exhaust_Air As Double = HP.Mass_Flow_Rate_Extract * HP.Air_CP 'For exhaust Air Stream ( Inside Properties)
+        Dim Eff, MCp_Min, Qe As Double
         ' This flag starts True and is set back to True after every bin. Only the current bin's
         ' comparison with ExtractDB can clear it.
         Dim Flow_Vary As Boolean = True
@@ -282,27 +281,27 @@ Imports System.Math
         End With
 
         'Effectiveness calculation for the Heatpipes
-        If Cp_Supply_Air <= Cp_Exhaust_Air Then
+        If MCp_Supply_Air <= MCp_Exhaust_Air Then
             ' The smaller capacity rate becomes the Cmin of the effectiveness method. When the two
             ' are equal, both Ifs assign the same value. If either rate is NaN, neither If runs
-            ' and FlowRate_S_Min stays 0.
-            FlowRate_S_Min = Cp_Supply_Air
+            ' and MCp_Min stays 0.
+            MCp_Min = MCp_Supply_Air
         End If
-        If Cp_Exhaust_Air <= Cp_Supply_Air Then
-            FlowRate_S_Min = Cp_Exhaust_Air
+        If MCp_Exhaust_Air <= MCp_Supply_Air Then
+            MCp_Min = MCp_Exhaust_Air
         End If
 
         ' Effectiveness is computed once and applied to every bin, since none of its arguments
         ' depend on the bin temperature.
-        Eff = HP.Effectiveness(HP.Fin_Type, HP.Fins_Per_Inch, FlowRate_S_Min, HP.No_Of_Rows, Cp_Supply_Air, Cp_Exhaust_Air)
+        Eff = HP.Effectiveness(HP.Fin_Type, HP.Fins_Per_Inch, MCp_Min, HP.No_Of_Rows, MCp_Supply_Air, MCp_Exhaust_Air)
 
-        ' Each bin's supply temperature moves toward ExtractDB by Eff * Cmin / Cp_Supply_Air of
-        ' the gap. Example: Eff 0.5, Cmin equal to Cp_Supply_Air, ExtractDB 22 and a 4 degree bin
-        ' give 4 + 0.5 * 18 = 13. A zero Cp_Supply_Air makes this NaN or infinite, and CInt then
+        ' Each bin's supply temperature moves toward ExtractDB by Eff * Cmin / MCp_Supply_Air of
+        ' the gap. Example: Eff 0.5, Cmin equal to MCp_Supply_Air, ExtractDB 22 and a 4 degree bin
+        ' give 4 + 0.5 * 18 = 13. A zero MCp_Supply_Air makes this NaN or infinite, and CInt then
         ' throws OverflowException for any bin that counts.
         For i = 0 To 9
             'NOw we have the values of effeciencey, Now the Modified DB at every BIN
-            Modified_DB = ArrayDB(i) + Eff * FlowRate_S_Min * (ExtractDB - ArrayDB(i)) / Cp_Supply_Air
+            Modified_DB = ArrayDB(i) + Eff * MCp_Min * (ExtractDB - ArrayDB(i)) / MCp_Supply_Air
 
             'Check for Vary flow rate
             If HP.OptHeating = OptHeating.Yes Then
@@ -316,7 +315,7 @@ Imports System.Math
 
             If Flow_Vary = True Then
                 ' Abs gives a positive saving for both heating and cooling. Mass_Flow_Rate_Supply
-                ' * Air_CP equals Cp_Supply_Air, so Qe = Eff * Cmin * |ExtractDB - bin|.
+                ' * Air_CP equals MCp_Supply_Air, so Qe = Eff * Cmin * |ExtractDB - bin|.
                 ' Continuing the example with a rate of 2010: Qe = 9 * 2010 = 18090.
                 Qe = Abs(ArrayDB(i) - Modified_DB) * HP.Mass_Flow_Rate_Supply * HP.Air_CP
                 ' Qe is divided by 1000 and then multiplied by the bin hours. Example: 18.09 *

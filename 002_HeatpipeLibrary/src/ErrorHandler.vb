@@ -402,9 +402,9 @@ Friend Class ErrorHandler
                                    ByVal supplyOnRH As Decimal, _
                                    ByVal supplyOffWB As Decimal, _
                                    ByVal supplyOffDB As Decimal, _
-                                   ByVal supplyOffRF As Decimal, _
-                                   ByVal airFlowIn As Decimal, _
-                                   ByVal airFlowOut As Decimal, _
+                                   ByVal supplyOffRH As Decimal, _
+                                   ByVal supplyVelocity As Decimal, _
+                                   ByVal extractVelocity As Decimal, _
                                    ByVal Air_Volume_Supply As Decimal, _
                                    ByVal Air_Volume_Extract As Decimal)
 

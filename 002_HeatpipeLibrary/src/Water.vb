@@ -20,7 +20,7 @@ Friend Class Water
     ''' The coefficients are class fields reassigned on every call, so no value carries from one
     ''' call to the next.
     ''' </summary>
-    Dim A, aaa, B, C As Double
+    Dim A, log_viscosity, B, C As Double
     Dim D, E As Double
     Dim rho, spec_vol As Double
 #End Region
@@ -70,7 +70,7 @@ Friend Class Water
     Public Function heat_capacity(ByVal Temperature As Double) As Double
 
         A = 4.18674
-        B = 0.00044876100000000005
+        B = 4.48761 * 10 ^ -4
         C = -0.00000943717
         D = 7.49972E-08
         ' At 20 C this is about 4192.5 J/(kg K).
@@ -87,12 +87,12 @@ Friend Class Water
     Public Function dynamic_viscosity(ByVal Temperature As Double) As Double
 
         A = 3.250108
-        B = -0.014188000000000001
+        B = -1.4188 * 10 ^ -2
         C = 0.00009597
         D = -0.00000034612
-        aaa = A + B * Temperature + C * Temperature ^ 2 + D * Temperature ^ 3
+        log_viscosity = A + B * Temperature + C * Temperature ^ 2 + D * Temperature ^ 3
         ' The exponent at 20 C is about 3.002, so the result is about 1004.5e-6 = 0.0010045 Pa s.
-        dynamic_viscosity = 10 ^ -6 * 10 ^ aaa
+        dynamic_viscosity = 10 ^ -6 * 10 ^ log_viscosity
     End Function
 #End Region
 
