@@ -1223,14 +1223,14 @@ Public Class Heat_Recovery_Heatpipe
     Friend ReadOnly Property Air_Velocity_Supply() As Double
 
         Get
-            Dim mSFA As Double
+            Dim supplyFaceArea As Double
 
-            mSFA = (Finned_Length_Supply / 1000) * (Finned_Height_Supply / 1000)
+            supplyFaceArea = (Finned_Length_Supply / 1000) * (Finned_Height_Supply / 1000)
 
 
             ' Volume in m3/s over face area in m2 gives m/s. A zero finned length or height
             ' divides by zero.
-            mSAV = Air_Volume_Supply / mSFA
+            mSAV = Air_Volume_Supply / supplyFaceArea
             Return mSAV
 
         End Get
@@ -1239,10 +1239,10 @@ Public Class Heat_Recovery_Heatpipe
     Friend ReadOnly Property Air_Velocity_Extract() As Double
 
         Get
-            Dim mEfa As Double
-            mEfa = (Finned_Length_Extract / 1000) * (Finned_Height_Extract / 1000)
+            Dim extractFaceArea As Double
+            extractFaceArea = (Finned_Length_Extract / 1000) * (Finned_Height_Extract / 1000)
 
-            mEAV = Air_Volume_Extract / mEfa
+            mEAV = Air_Volume_Extract / extractFaceArea
             Return mEAV
         End Get
     End Property
@@ -1347,12 +1347,12 @@ Public Class Heat_Recovery_Heatpipe
     ''' efficiency.
     ''' </summary>
     Private Sub Heatpipe_Sizing_Rating()
-        Dim mEff, mCPmin, MCpSupply, MCpExtract, TObj_In_Extract_Dry_Bulb, TObj_Out_Dry_Bulb_Extract, TObj_Out_Dry_Bulb_SA As Double
+        Dim eff, mCPmin, MCpSupply, MCpExtract, TObj_In_Extract_Dry_Bulb, TObj_Out_Dry_Bulb_Extract, TObj_Out_Dry_Bulb_SA As Double
         Dim TSA_IN_ST As Double
 
         TSA_IN_ST = Supply_On_Properties.Dry_Bulb
         TObj_In_Extract_Dry_Bulb = Extract_On_Properties.Dry_Bulb
-        mEff = 0
+        eff = 0
         MCpSupply = (Mass_Flow_Rate_Supply * Air_CP)
         MCpExtract = (Mass_Flow_Rate_Extract * Air_CP)
 
@@ -1368,19 +1368,19 @@ Public Class Heat_Recovery_Heatpipe
             mCPmin = MCpExtract
         End If
 
-        mEff = Effectiveness(Fin_Type, Fins_Per_Inch, mCPmin, No_Of_Rows, MCpSupply, MCpExtract)
-        ' Same energy balance on both streams: the duty mEff*Cmin*(extract on - supply on) leaves
+        eff = Effectiveness(Fin_Type, Fins_Per_Inch, mCPmin, No_Of_Rows, MCpSupply, MCpExtract)
+        ' Same energy balance on both streams: the duty eff*Cmin*(extract on - supply on) leaves
         ' one stream and enters the other, each divided by its own capacity rate.
-        TObj_Out_Dry_Bulb_Extract = TObj_In_Extract_Dry_Bulb - (mEff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpExtract)
-        TObj_Out_Dry_Bulb_SA = TSA_IN_ST + (mEff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpSupply)
-        mEff = 0
+        TObj_Out_Dry_Bulb_Extract = TObj_In_Extract_Dry_Bulb - (eff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpExtract)
+        TObj_Out_Dry_Bulb_SA = TSA_IN_ST + (eff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpSupply)
+        eff = 0
         ' The absolute values keep the stored efficiency non-negative whether the supply is being
         ' heated or cooled.
-        mEff = Math.Abs(MCpSupply * (TSA_IN_ST - TObj_Out_Dry_Bulb_SA)) / Math.Abs(mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST))
+        eff = Math.Abs(MCpSupply * (TSA_IN_ST - TObj_Out_Dry_Bulb_SA)) / Math.Abs(mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST))
 
         Extract_Off_Properties.Dry_Bulb = TObj_Out_Dry_Bulb_Extract
         Supply_Off_Properties.Dry_Bulb = TObj_Out_Dry_Bulb_SA
-        Heatpipe_Efficiency = mEff * 100
+        Heatpipe_Efficiency = eff * 100
     End Sub
     ''' <summary>
     ''' Chooses rows and fins per inch for a target effectiveness. The target comes from either a
@@ -1388,7 +1388,7 @@ Public Class Heat_Recovery_Heatpipe
     ''' back, so any values set before Go are replaced.
     ''' </summary>
     Private Sub Heatpipe_Sizing_Selection()
-        Dim mEff As Double
+        Dim eff As Double
         Dim iRows As Integer
         Dim ifpi As Integer
         Dim mCPmin, MCpSupply, MCpExtract, TObj_In_Extract_Dry_Bulb, TObj_Out_Dry_Bulb_Extract, TObj_Out_Dry_Bulb_SA As Double
@@ -1398,7 +1398,7 @@ Public Class Heat_Recovery_Heatpipe
         TSA_IN_ST = Supply_On_Properties.Dry_Bulb
         TS_min = 0
         TObj_In_Extract_Dry_Bulb = Extract_On_Properties.Dry_Bulb
-        mEff = 0
+        eff = 0
         MCpSupply = (Mass_Flow_Rate_Supply * Air_CP)
         MCpExtract = (Mass_Flow_Rate_Extract * Air_CP)
 
@@ -1424,22 +1424,22 @@ Public Class Heat_Recovery_Heatpipe
             ' converted back to Double, e.g. 5.678 becomes 5.68.
             TSA_Obj_Ray = Format(TObj_Out_Dry_Bulb_SA - TSA_IN_ST, "0.00")
             TS_min = TObj_In_Extract_Dry_Bulb - TSA_IN_ST
-            mEff = MCpSupply * TSA_Obj_Ray / (mCPmin * TS_min)
-            Heatpipe_Efficiency = mEff * 100
+            eff = MCpSupply * TSA_Obj_Ray / (mCPmin * TS_min)
+            Heatpipe_Efficiency = eff * 100
             ' When the Efficiency is known
         Else
 
             ' Supply_Off(Long) stored this as a percentage; 65 is used as 0.65.
-            mEff = Heatpipe_Efficiency / 100
+            eff = Heatpipe_Efficiency / 100
 
-            TObj_Out_Dry_Bulb_SA = TSA_IN_ST + (mEff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpSupply)
+            TObj_Out_Dry_Bulb_SA = TSA_IN_ST + (eff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpSupply)
             Supply_Off_Properties.Dry_Bulb = TObj_Out_Dry_Bulb_SA
 
         End If
 
         ' Extract off follows from the same duty. Example with equal flows, 0.6 effectiveness,
         ' supply on 30 and extract on 24: supply off is 26.4 and extract off is 27.6.
-        TObj_Out_Dry_Bulb_Extract = TObj_In_Extract_Dry_Bulb - (mEff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpExtract)
+        TObj_Out_Dry_Bulb_Extract = TObj_In_Extract_Dry_Bulb - (eff * mCPmin * (TObj_In_Extract_Dry_Bulb - TSA_IN_ST) / MCpExtract)
         Extract_Off_Properties.Dry_Bulb = TObj_Out_Dry_Bulb_Extract
         iRows = 1
         ifpi = 6
@@ -1449,7 +1449,7 @@ Public Class Heat_Recovery_Heatpipe
         ' are skipped, so rows go 1,2,3,4,6,8,9,10,11,12. The loop stops once rows reach 12, even
         ' if the target is not met, leaving 12 rows at 6 FPI. Only Amcoil and Ripple ever step to
         ' the next row.
-        While Effectiveness(Fin_Type, ifpi, mCPmin, iRows, MCpSupply, MCpExtract) < mEff And iRows < 12
+        While Effectiveness(Fin_Type, ifpi, mCPmin, iRows, MCpSupply, MCpExtract) < eff And iRows < 12
 
             ifpi += 1
             If Fin_Type = FinType.Amcoil Then
@@ -1773,7 +1773,7 @@ Public Class Heat_Recovery_Heatpipe
     ''' </summary>
     Friend Sub Cal_Supply_And_Extract_Properties()
 
-        Dim Common_Question As New Psychrometric
+        Dim ps As New Psychrometric
         Dim sBS, sAS, eBS, eAs, sASOFRh, sAsOfWB, eASOfWb As Double
         Dim sAsEnth, easEnth As Double
 
@@ -1783,9 +1783,9 @@ Public Class Heat_Recovery_Heatpipe
         Dim esOffDB As Double = Extract_Off_Properties.Dry_Bulb
 
         Dim sWetAir As Double = 0
-        Dim sEfternsWetAir As Double = 0
+        Dim eWetAir As Double = 0
         Dim sWetAirReturn As Double = 0
-        Dim eRelativeHumidityReturn As Double = 0
+        Dim eWetAirReturn As Double = 0
         Dim sEnthalpyReturn As Double = 0
         Dim eEnthalpyReturn As Double = 0
         '   calculating the Properties for  supply On Condition 
@@ -1794,23 +1794,23 @@ Public Class Heat_Recovery_Heatpipe
             ' OptWetBulb is set only by the Supply_On calls but governs the extract stream too.
             ' Both inlets must be given in the same form, wet bulb or RH.
             sBS = Supply_On_Properties.Wet_Bulb
-            sWetAir = Common_Question.Humidity_Ratio_WB(sBS, ssDB)
+            sWetAir = ps.Humidity_Ratio_WB(sBS, ssDB)
             ' Negative humidity ratios from the psychrometric functions are clamped to 0 before RH
             ' or wet bulb is derived.
             If sWetAir < 0 Then sWetAir = 0
-            sAsOfWB = Common_Question.Relative_Humidity(ssDB, sWetAir)
+            sAsOfWB = ps.Relative_Humidity(ssDB, sWetAir)
             Supply_On_Properties.Relative_Humidity = sAsOfWB
         Else
             sAS = Supply_On_Properties.Relative_Humidity
 
 
-            sWetAir = Common_Question.Humidity_Ratio_RH(ssDB, sAS)
+            sWetAir = ps.Humidity_Ratio_RH(ssDB, sAS)
             If sWetAir < 0 Then sWetAir = 0
-            sBS = Common_Question.Wet_Bulb_Temperature(ssDB, sAS, sWetAir)
+            sBS = ps.Wet_Bulb_Temperature(ssDB, sAS, sWetAir)
             Supply_On_Properties.Wet_Bulb = sBS
         End If
 
-        sEnthalpyReturn = Common_Question.Enthalpy(ssDB, sWetAir)
+        sEnthalpyReturn = ps.Enthalpy(ssDB, sWetAir)
         Supply_On_Properties.Humidity_Ratio = sWetAir
         Supply_On_Properties.Enthalpy = sEnthalpyReturn
 
@@ -1819,12 +1819,12 @@ Public Class Heat_Recovery_Heatpipe
         sWetAirReturn = sWetAir
         ' Sensible-only first pass: supply off keeps the supply on humidity ratio at the new dry
         ' bulb. RH can exceed 100 here, and the check below relies on that.
-        sASOFRh = Common_Question.Relative_Humidity(ssOffDB, sWetAirReturn)
-        sAsOfWB = Common_Question.Wet_Bulb_Temperature(ssOffDB, sASOFRh, sWetAirReturn)
+        sASOFRh = ps.Relative_Humidity(ssOffDB, sWetAirReturn)
+        sAsOfWB = ps.Wet_Bulb_Temperature(ssOffDB, sASOFRh, sWetAirReturn)
         Supply_Off_Properties.Humidity_Ratio = sWetAirReturn
         Supply_Off_Properties.Relative_Humidity = sASOFRh
         Supply_Off_Properties.Wet_Bulb = sAsOfWB
-        sAsEnth = Common_Question.Enthalpy(ssOffDB, sWetAirReturn)
+        sAsEnth = ps.Enthalpy(ssOffDB, sWetAirReturn)
         Supply_Off_Properties.Enthalpy = sAsEnth
 
         'calculating the values for extract 
@@ -1833,9 +1833,9 @@ Public Class Heat_Recovery_Heatpipe
         If OptWetBulb Then
 
             eBS = Extract_On_Properties.Wet_Bulb
-            sEfternsWetAir = Common_Question.Humidity_Ratio_WB(eBS, esDB)
-            If sEfternsWetAir < 0 Then sEfternsWetAir = 0
-            eASOfWb = Common_Question.Relative_Humidity(esDB, sEfternsWetAir)
+            eWetAir = ps.Humidity_Ratio_WB(eBS, esDB)
+            If eWetAir < 0 Then eWetAir = 0
+            eASOfWb = ps.Relative_Humidity(esDB, eWetAir)
 
             Extract_On_Properties.Relative_Humidity = eASOfWb
         Else
@@ -1844,24 +1844,24 @@ Public Class Heat_Recovery_Heatpipe
             eAs = Extract_On_Properties.Relative_Humidity
 
 
-            sEfternsWetAir = Common_Question.Humidity_Ratio_RH(esDB, eAs)
-            If sEfternsWetAir < 0 Then sEfternsWetAir = 0
-            eBS = Common_Question.Wet_Bulb_Temperature(esDB, eAs, sEfternsWetAir)
+            eWetAir = ps.Humidity_Ratio_RH(esDB, eAs)
+            If eWetAir < 0 Then eWetAir = 0
+            eBS = ps.Wet_Bulb_Temperature(esDB, eAs, eWetAir)
             Extract_On_Properties.Wet_Bulb = eBS
         End If
-        eEnthalpyReturn = Common_Question.Enthalpy(esDB, sEfternsWetAir)
-        Extract_On_Properties.Humidity_Ratio = sEfternsWetAir
+        eEnthalpyReturn = ps.Enthalpy(esDB, eWetAir)
+        Extract_On_Properties.Humidity_Ratio = eWetAir
         Extract_On_Properties.Enthalpy = eEnthalpyReturn
 
         ' calculating the Properties for extract off Condition
-        eRelativeHumidityReturn = sEfternsWetAir
+        eWetAirReturn = eWetAir
 
-        eASOfWb = Common_Question.Relative_Humidity(esOffDB, eRelativeHumidityReturn)
-        eBS = Common_Question.Wet_Bulb_Temperature(esOffDB, eASOfWb, eRelativeHumidityReturn)
-        Extract_Off_Properties.Humidity_Ratio = eRelativeHumidityReturn
+        eASOfWb = ps.Relative_Humidity(esOffDB, eWetAirReturn)
+        eBS = ps.Wet_Bulb_Temperature(esOffDB, eASOfWb, eWetAirReturn)
+        Extract_Off_Properties.Humidity_Ratio = eWetAirReturn
         Extract_Off_Properties.Relative_Humidity = eASOfWb
         Extract_Off_Properties.Wet_Bulb = eBS
-        easEnth = Common_Question.Enthalpy(esOffDB, eRelativeHumidityReturn)
+        easEnth = ps.Enthalpy(esOffDB, eWetAirReturn)
         Extract_Off_Properties.Enthalpy = easEnth
         ' Only the cooled stream can saturate. When cooling the supply that is the supply side,
         ' when heating it is the extract side.
@@ -1871,12 +1871,12 @@ Public Class Heat_Recovery_Heatpipe
                 ' enthalpy gain scaled by extract/supply volume. Equal volumes make the drops
                 ' equal.
                 sAsEnth = sEnthalpyReturn - ((easEnth - eEnthalpyReturn) * (Air_Volume_Extract / Air_Volume_Supply))
-                ssOffDB = Common_Question.HR_Saturation_Temperature(sAsEnth, ssOffDB)
+                ssOffDB = ps.HR_Saturation_Temperature(sAsEnth, ssOffDB)
                 ' RH is set to exactly 100. Heat_Recovered tests for exactly 100 to switch to the
                 ' enthalpy method.
                 sASOFRh = 100
-                sWetAirReturn = Common_Question.Humidity_Ratio_RH(ssOffDB, sASOFRh)
-                sAsOfWB = Common_Question.Wet_Bulb_Temperature(ssOffDB, sASOFRh, sWetAirReturn)
+                sWetAirReturn = ps.Humidity_Ratio_RH(ssOffDB, sASOFRh)
+                sAsOfWB = ps.Wet_Bulb_Temperature(ssOffDB, sASOFRh, sWetAirReturn)
                 Supply_Off_Properties.Dry_Bulb = ssOffDB
                 Supply_Off_Properties.Humidity_Ratio = sWetAirReturn
                 Supply_Off_Properties.Relative_Humidity = sASOFRh
@@ -1892,13 +1892,13 @@ Public Class Heat_Recovery_Heatpipe
                 ' Mirror of the supply case: extract enthalpy falls by the supply enthalpy gain
                 ' scaled by supply/extract volume.
                 easEnth = eEnthalpyReturn - ((sAsEnth - sEnthalpyReturn) * (Air_Volume_Supply / Air_Volume_Extract))
-                esOffDB = Common_Question.HR_Saturation_Temperature(easEnth, esOffDB)
+                esOffDB = ps.HR_Saturation_Temperature(easEnth, esOffDB)
                 eASOfWb = 100
-                eRelativeHumidityReturn = Common_Question.Humidity_Ratio_RH(esOffDB, eASOfWb)
-                eBS = Common_Question.Wet_Bulb_Temperature(esOffDB, eASOfWb, eRelativeHumidityReturn)
+                eWetAirReturn = ps.Humidity_Ratio_RH(esOffDB, eASOfWb)
+                eBS = ps.Wet_Bulb_Temperature(esOffDB, eASOfWb, eWetAirReturn)
 
                 Extract_Off_Properties.Dry_Bulb = esOffDB
-                Extract_Off_Properties.Humidity_Ratio = eRelativeHumidityReturn
+                Extract_Off_Properties.Humidity_Ratio = eWetAirReturn
                 Extract_Off_Properties.Relative_Humidity = eASOfWb
                 Extract_Off_Properties.Wet_Bulb = eBS
                 Extract_On_Properties.Enthalpy = eEnthalpyReturn
@@ -1914,7 +1914,6 @@ Public Class Heat_Recovery_Heatpipe
 
     Friend ReadOnly Property Coil_Code() As String
         Get
-            Dim T1 As TubeDia = Tube_Diameter
             ' Str$ puts a leading space before positive numbers, hence Trim. The length adds 100,
             ' e.g. "1/2HPS8.4-31Tx2100".
             mCC = "1/2HPS" & Trim$(Str$(Fins_Per_Inch)) & "." & Trim$(Str$(No_Of_Rows)) & "-" & Trim$(Str$(Tubes_High_Dubai)) & "Tx" & (Finned_Length_Supply + Finned_Length_Extract + 100)
@@ -2441,7 +2440,7 @@ Public Class Heat_Recovery_Heatpipe
         ' divides by 0.9, and 100 would divide by zero.
         Dim grossCost As Double = Block_Cost + var15 + Var5
 
-        grossCost = grossCost / (1 - CType(CV28 / 100, Double))
+        grossCost = grossCost / (1 - CV28 / 100)
 
         ' Var11 is replaced by casing weight cost plus drain pan. The prime cost below and the
         ' price call use this value.
@@ -2738,8 +2737,7 @@ Public Class Heat_Recovery_Heatpipe
         End Get
     End Property
     Friend Sub BinData()
-        Dim mbd As New BinData(Me)
-        Me.mBD = mbd
+        Me.mBD = New BinData(Me)
     End Sub
     Friend Property Bin_Data() As BinData
         Get
