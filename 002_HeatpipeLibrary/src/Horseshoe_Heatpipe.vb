@@ -508,11 +508,9 @@
 
     Friend ReadOnly Property Tubes_High_Dubai() As Integer
         Get
-            Dim Result As Integer
             ' The pitch is the literal 31.75, not Tube_Pitch. Fix truncates, so a height of 1000
             ' gives 31 tubes.
-            Result = CInt(Fix(Me.Height / 31.75))
-            mTubeHighDubai = Result
+            mTubeHighDubai = CInt(Fix(Me.Height / 31.75))
             Return mTubeHighDubai
         End Get
     End Property
@@ -521,11 +519,9 @@
 
     Friend ReadOnly Property ActualFaceHeight() As Double
         Get
-            Dim Result As Double
             ' Face height is trimmed down to whole tube pitches. For 1000 mm: Fix(31.5) × 31.75 =
             ' 984.25 mm. Any height below one pitch gives 0.
-            Result = Fix(Height / Tube_Pitch) * Tube_Pitch
-            mActualFaceHeight = CType(Result, Double)
+            mActualFaceHeight = Fix(Height / Tube_Pitch) * Tube_Pitch
             Return Me.mActualFaceHeight
         End Get
     End Property
@@ -722,7 +718,7 @@
     Friend Sub SelectionMode()
         Dim ps As New Psychrometric
         Dim dbPre As Double = Me.Air_off_Heatpipe_Reheat_Properties.Dry_Bulb
-        Dim hum, hum1 As Double
+        Dim hum As Double
 
         ' Reheat is sensible heating only, so the humidity ratio leaving reheat equals the one
         ' entering it. Both positions get the same value, and the coil-off dry bulb is then found
@@ -734,10 +730,9 @@
             Dim rhPrePost As Double = Me.Air_off_Heatpipe_Reheat_Properties.Relative_Humidity
             hum = ps.Humidity_Ratio_RH(dbPre, rhPrePost)
         End If
-        hum1 = hum
         Me.Air_off_Heatpipe_Reheat_Properties.Humidity_Ratio = hum
-        Me.Air_On_Heatpipe_Reheat_Properties.Humidity_Ratio = hum1
-        Me.Air_On_Heatpipe_Reheat_Properties.Dry_Bulb = ps.Air_Off_Cooling_Coil_Dry_Bulb(hum1)
+        Me.Air_On_Heatpipe_Reheat_Properties.Humidity_Ratio = hum
+        Me.Air_On_Heatpipe_Reheat_Properties.Dry_Bulb = ps.Air_Off_Cooling_Coil_Dry_Bulb(hum)
 
         ' Sizing must follow the dry-bulb step because it needs the conditions found above. Go
         ' calls this before Cal_Air_Off_Cooling_Coil, which reads the humidity ratio stored here.
@@ -913,10 +908,8 @@
 
     Friend ReadOnly Property Tubes_High() As Integer
         Get
-            Dim TubesHighNew As Integer
             'This need the real Face height to be calculated.
-            TubesHighNew = CInt(Me.ActualFaceHeight / Tube_Pitch)
-            mTubeHigh = TubesHighNew
+            mTubeHigh = CInt(Me.ActualFaceHeight / Tube_Pitch)
             Return mTubeHigh
         End Get
     End Property
@@ -1424,14 +1417,11 @@
 
 
         Dim thk As Double
-        Dim RibLegnth As Double
 
         If Me.No_Of_Rows < 3 Then
             thk = 0.155
-            RibLegnth = 0.125
         Else
             thk = 0.19
-            RibLegnth = 0.16
         End If
 
         'cSP
@@ -1450,10 +1440,8 @@
         Dim LiftingGear As Double = 0
         If Me.No_Of_Rows < 3 Then
             thk = 0.125
-            RibLegnth = 0.125
         Else
             thk = 0.16
-            RibLegnth = 0.16
         End If
 
         LiftingGear = (Me.Width / 1000) * thk * 0.0016

@@ -20,7 +20,6 @@ Public Class Straight_Heatpipe
         Dim CPLC1 As Double = 0
         Dim DPC1 As Double = 0
 
-        Dim NCSP As Long = 0
         Dim NTR As Integer = Tubes_High
         Dim NRO As Integer = No_Of_Rows
         Dim NPPI As Integer = Fins_Per_Inch
@@ -54,7 +53,7 @@ Public Class Straight_Heatpipe
         SPLC = mobjCosting.Side_Plate_Cost(Finnedwidth, NRO, FMAT, DEPTH)
         CSPC1 = mobjCosting.CSP_Cost(NTR, FMAT, NRO, DEPTH)
         CPLC1 = mobjCosting.Cover_Plate_Cost(NTR, FMAT, NRO, DEPTH)
-        If Drainpan_Type <> 0 Then
+        If Drainpan_Type <> DrainpanType.None Then
             If Drainpan_Type = DrainpanType.Perforated_Base_Galvanised_Sheet Or _
             Drainpan_Type = DrainpanType.Perforated_Base_Stainless_Sheet Then
                 DPC1 = mobjCosting.Perforated_Base_Cost(Drainpan_Type, FMAT, NRO, Finnedwidth, DEPTH)
