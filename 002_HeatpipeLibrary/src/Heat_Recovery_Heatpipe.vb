@@ -2006,11 +2006,11 @@ Public Class Heat_Recovery_Heatpipe
         ' Fin count along the full length: e.g. (2000+100)/25.4*8 is about 661.4.
         Dim Fins_Per_Meter As Double = (mNominalLength + 100) / 25.4 * mFPI 'Fin per meter total length of the fin
         ' Row depth in inches, rows * 27.5 mm, rounded to 2 places: 4 rows give 4.33.
-        Dim Coil_height_in_meters As Double = Math.Round((27.5 / 25.4) * mNoOfRows, 2) 'coil height in meters 
+        Dim Coil_Depth_in_Inches As Double = Math.Round((27.5 / 25.4) * mNoOfRows, 2)
 
         ' Product of tube height and row depth, both in cm. Example: 31 tubes give 98.425 cm, 4.33
         ' in gives 10.998 cm, product about 1082.5.
-        Dim Coil_Height_in_Cms As Double = (mNoOfTubesHigh * 1.25 * 2.54) * (Coil_height_in_meters * 2.54) 'height of coil in cms
+        Dim Coil_Height_in_Cms As Double = (mNoOfTubesHigh * 1.25 * 2.54) * (Coil_Depth_in_Inches * 2.54) 'height of coil in cms
 
         Dim serviceFactor As Double = 0
         Dim FinThickness As Double = 0
@@ -2136,13 +2136,13 @@ Public Class Heat_Recovery_Heatpipe
         Dim coatingCost As Double = 0
 
         ' coating area without fins
-        Dim coatingareaincm As Double = ((mNominalLength + 100) / 25.4) * (mNoOfTubesHigh * 1.25) / 144
+        Dim coatingAreaInSqFt As Double = ((mNominalLength + 100) / 25.4) * (mNoOfTubesHigh * 1.25) / 144
         ' Coating area is tube length in inches times tube-height in inches over 144, i.e. square
         ' feet. Example: 82.68 * 38.75 / 144 is about 22.25.
         Dim weightofendcasinginflater As Double = 0.15 * 44
         Dim glassfibertotalincft As Double = 2.4
 
-        CoatingArea = Math.Round(coatingareaincm, 2)
+        CoatingArea = Math.Round(coatingAreaInSqFt, 2)
 
         ' Rate per unit area: Heresite case 0.15*44+2.4 = 9.0, Heresite fins 0.12*44+1.92 = 7.2.
         ' Bronze glow is 28 up to 2 rows, 33 at 3, 40 at 4, 42 above 4. Other coating types cost
@@ -2151,32 +2151,32 @@ Public Class Heat_Recovery_Heatpipe
             coatingCost = 0
         ElseIf Coating = CoatingType.Heresite_Case Then
             'calculations for heresite coating in 
-            coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+            coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
 
         ElseIf Coating = CoatingType.Heresite_Fins Then
             ' calculations for heresite for fins only
             weightofendcasinginflater = 0.12 * 44
             glassfibertotalincft = 1.92
-            coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+            coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
 
         ElseIf Coating = CoatingType.Bronze_Glow_Fins Or Coating = CoatingType.Bronze_Glow_Case Then
             ' bronze glow calculations
             If mNoOfRows <= 2 Then
                 weightofendcasinginflater = 24
                 glassfibertotalincft = 4
-                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
             ElseIf mNoOfRows = 3 Then
                 weightofendcasinginflater = 29
                 glassfibertotalincft = 4
-                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
             ElseIf mNoOfRows = 4 Then
                 weightofendcasinginflater = 35
                 glassfibertotalincft = 5
-                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
             ElseIf mNoOfRows > 4 Then
                 weightofendcasinginflater = 35
                 glassfibertotalincft = 7
-                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingareaincm)
+                coatingCost = ((weightofendcasinginflater + glassfibertotalincft) * coatingAreaInSqFt)
             End If
 
         End If
