@@ -88,16 +88,16 @@ Public Class GeneralCosting
 
         Dim mCPK As Double = 0
 
-        ' These rates equal CV.CV1 to CV.CV3 but are written inline. Any other FinMat leaves the
+        ' The rates are CV.CV1 to CV.CV3. Any other FinMat leaves the
         ' rate at 0, so the fin cost is 0.
         Select Case FinMat
             '        'THE FIN magnitude IS DETERMINED
             Case FinMat.Aluminium
-                mCPK = 18.61
+                mCPK = CV.CV1
             Case FinMat.Copper
-                mCPK = 46.68
+                mCPK = CV.CV2
             Case FinMat.Vinyl
-                mCPK = 22.61
+                mCPK = CV.CV3
         End Select
 
         Fin_Costing = mW * mCPK
@@ -117,7 +117,7 @@ Public Class GeneralCosting
         mPL = Rows * mPN
         mPCMad = 0
         mPCMad = 145 * (Width + 0.02 * Width) * 0.0254
-        Tube_Costing = (mPL + mPCMad) * 44.18
+        Tube_Costing = (mPL + mPCMad) * CV.CV4
 
     End Function
 
@@ -150,17 +150,17 @@ Public Class GeneralCosting
         ' and more fall to 0 through the Rows < 10 test, and all of these end at the 52 minimum.
         Select Case Rows
             Case 1
-                mPR = 135
+                mPR = CV.CV13
             Case 2
-                mPR = 135
+                mPR = CV.CV14
             Case 3
-                mPR = 135
+                mPR = CV.CV15
             Case 4
-                mPR = 148.5
+                mPR = CV.CV16
             Case 6
-                mPR = 179.7
+                mPR = CV.CV17
             Case 8
-                mPR = 217.4
+                mPR = CV.CV18
             Case Else
                 mPR = 0
         End Select
@@ -174,9 +174,8 @@ Public Class GeneralCosting
 
         ' INCASE mP is less than minimum order
 
-        If mP < 52 Then
-            mP = 0
-            mP = 52
+        If mP < CV.CV19 Then
+            mP = CV.CV19
         End If
 
         Blygold_Costing = mP
@@ -195,7 +194,7 @@ Public Class GeneralCosting
 
         ' This charges half of the 0.23 per-tube brazing rate (CV7); the Horseshoe and Straight
         ' overrides charge the full rate. Example, 4 rows x 10 high: 4.6.
-        Braze_Costing = Rows * TubesHigh * 0.23 * 0.5
+        Braze_Costing = Rows * TubesHigh * CV.CV7 * 0.5
 
     End Function
 
@@ -214,11 +213,11 @@ Public Class GeneralCosting
         mSPF = 0
         mSP = 0
         mSPW = Width / 1000
-        ' CasingMat = 0 selects whichever material has enum value 0, at 5.65. Stainless_316 is 24
+        ' Galvanised, and Mild_Steel with it, is rated at 5.65 (CV23). Stainless_316 is 24
         ' and every other material is 20. The same three-way rate appears in each plate, drain pan
         ' and base method.
-        If CasingMat = 0 Then
-            mSPC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mSPC1 = CV.CV23
         ElseIf (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
             mSPC1 = 24
         Else
@@ -247,8 +246,8 @@ Public Class GeneralCosting
         mEF = 0
         mEP = 0
 
-        If CasingMat = 0 Then
-            mEC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mEC1 = CV.CV23
         Else
             If (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
                 mEC1 = 24
@@ -274,8 +273,8 @@ Public Class GeneralCosting
         mCF = 0
         mCP = 0
 
-        If CasingMat = 0 Then
-            mCC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mCC1 = CV.CV23
         Else
             If (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
                 mCC1 = 24
@@ -303,8 +302,8 @@ Public Class GeneralCosting
         mCPF = 0
         mCPP = 0
 
-        If CasingMat = 0 Then
-            mC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mC1 = CV.CV23
         Else
             If (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
                 mC1 = 24
@@ -680,15 +679,15 @@ Friend Class HorseshoeCosting
 
         End If
         Dim mCSTW1 As Double
-        mCSTW1 = mP1 * Rows * 18.5
+        mCSTW1 = mP1 * Rows * CV.CV20
         'WRAP AROUND WEIGHT
         mTMC1 = 0.5 * ((2 * (internal_depth + 120)) + ((Rows - 1) * 2) * 27.5) * 1.1
         ' Tube area 0.000016575 m^2 times wrap length in metres times 8960 gives kg per
         ' wrap-around, which is then priced at 29.78. The length is half of twice (depth + 120)
         ' plus 55 per extra row, with 10% added.
-        mCSW = 0.000016575 * (mTMC1 / 1000) * 8960
-        Wrap_Around_Cost = mPYSW * mCSW * 29.78  ' FIX PRICE AS SUPPLIED
-        Tail_Cost = mPYSTW * 0.4    ' fix price 
+        mCSW = 0.000016575 * (mTMC1 / 1000) * CV.cu_Density
+        Wrap_Around_Cost = mPYSW * mCSW * CV.CV10  ' FIX PRICE AS SUPPLIED
+        Tail_Cost = mPYSTW * CV.CV12    ' fix price 
         Refrigerant = mCSTW1
 
         ' Globel Variable
@@ -740,11 +739,11 @@ Friend Class HorseshoeCosting
         Dim mCPK As Double = 0
         Select Case FinMat
             Case FinMat.Aluminium
-                mCPK = 18.61
+                mCPK = CV.CV1
             Case FinMat.Copper
-                mCPK = 46.68
+                mCPK = CV.CV2
             Case FinMat.Vinyl
-                mCPK = 22.61
+                mCPK = CV.CV3
         End Select
         ' Example, 20 high, 1000 wide, 10 FPI, 4 rows, aluminium: 27.304, x0.14 = 3.823, x2.7
         ' x1.09 = 11.25 kg, x18.61 = 209.36.
@@ -757,10 +756,9 @@ Friend Class HorseshoeCosting
         ' Tube section 0.0000166 m^2 (Cross_sectional_Area) x length in m x tubes x 8960 kg/m^3
         ' (cu_Density) gives copper mass in kg. There is no end allowance here, unlike
         ' StraightCosting.
-        mPMT = 0.0000166 * ((Width + 0) / 1000) * Rows * TubesHigh * 8960 ' tube weight in kgs
-        Dim mPCMad1 As Double = mPMT * 44.18
+        mPMT = CV.Cross_sectional_Area * ((Width + 0) / 1000) * Rows * TubesHigh * CV.cu_Density ' tube weight in kgs
         Globel.TubeWeight = mPMT
-        Tube_Costing = mPCMad1
+        Tube_Costing = mPMT * CV.CV4
     End Function
 
 
@@ -780,7 +778,7 @@ Friend Class HorseshoeCosting
 
     Friend Overrides Function Braze_Costing(ByVal Rows As Integer, ByVal TubesHigh As Integer) As Double
 
-        Braze_Costing = (Rows * TubesHigh) * 0.23
+        Braze_Costing = (Rows * TubesHigh) * CV.CV7
     End Function
 
 #Disable Warning BC42301 ' XML comment tag should be followed by single quote character
@@ -794,7 +792,6 @@ Friend Class HorseshoeCosting
     Friend Overrides Function End_Plate_Cost(ByVal TubesHigh As Integer, ByVal Rows As Integer, ByVal CasingMat As CasingMat, ByVal Depth As Integer) As Double
         ' FLAT END plates cost vary with no of circuits 
         Dim mTWP0 As Double = TubesHigh * 31.75 + 82 ' in mm
-        Dim mTCW0 As Double = 0.0
         Dim mTFC As Double = 0
 
         If Rows < 2 Then
@@ -805,8 +802,7 @@ Friend Class HorseshoeCosting
 
         mTFC = mTFC + 80
 
-        mTCW0 = mTWP0 * mTFC * 4 * 1.519 / 1000000
-        End_Plate_Cost = mTCW0
+        End_Plate_Cost = mTWP0 * mTFC * 4 * 1.519 / 1000000
 
     End Function
 
@@ -820,8 +816,8 @@ Friend Class HorseshoeCosting
 
         mSPW = Width / 1000
 
-        If CasingMat = 0 Then
-            mSPC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mSPC1 = CV.CV23
         ElseIf (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
             mSPC1 = 24
         Else
@@ -883,11 +879,11 @@ Friend Class StraightCosting
         Dim mCPK As Double = 0
         Select Case FinMat
             Case FinMat.Aluminium
-                mCPK = 18.61
+                mCPK = CV.CV1
             Case FinMat.Copper
-                mCPK = 46.68
+                mCPK = CV.CV2
             Case FinMat.Vinyl
-                mCPK = 22.61
+                mCPK = CV.CV3
         End Select
         Fin_Costing = mF * mCPK
     End Function
@@ -897,10 +893,9 @@ Friend Class StraightCosting
         Dim mPMT As Double = 0
         ' Each tube gets 45 mm over width and 2% on the mass. Example, 1000 wide, 4 rows, 20 high:
         ' 0.0000166 x 1.045 x 80 x 8960 x 1.02 = 12.68 kg, x44.18 = 560.3.
-        mPMT = 0.0000166 * ((Width + 45) / 1000) * Rows * TubesHigh * 8960 * 1.02 ' tube weight in kgs
-        Dim mPCMad1 As Double = mPMT * 44.18
+        mPMT = CV.Cross_sectional_Area * ((Width + 45) / 1000) * Rows * TubesHigh * CV.cu_Density * 1.02 ' tube weight in kgs
         Globel.TubeWeight = mPMT
-        Tube_Costing = mPCMad1
+        Tube_Costing = mPMT * CV.CV4
     End Function
 
 
@@ -920,7 +915,7 @@ Friend Class StraightCosting
 #Enable Warning BC42301 ' XML comment tag should be followed by single quote character
 
     Friend Overrides Function Braze_Costing(ByVal Rows As Integer, ByVal TubesHigh As Integer) As Double
-        Braze_Costing = (Rows * TubesHigh) * 0.23
+        Braze_Costing = (Rows * TubesHigh) * CV.CV7
     End Function
 
 
@@ -951,22 +946,17 @@ Friend Class StraightCosting
         ' Example, 20 high, 4 rows, finned height 1000: 40 x (47168 / 7000 + 3) / 35.2 = 11.07,
         ' priced at 18.5 = 204.7. Globel.Refrig gets mL x Rows.
         mL = ((TubesHigh / 2) * Rows) * (((0.67 * Finned_Height_Supply * 2 * 2.2) * 16) / 7000 + 3) / 35.2
-        Dim mLpm As Double
-        mLpm = mL * 18.5
         Globel.Refrig = mL * Rows
-        R22_Costing = mLpm
+        R22_Costing = mL * CV.CV20
 
     End Function
 
 
     Friend Function Eliminator_Costing(ByVal Width As Long, ByVal TubesHigh As Integer, ByVal TP As Double) As Double
 
-        Dim mEl As Double
         ' Int truncates, so partial units are dropped. Example, width 1000, 20 high, TP 38.1: 40 x
         ' 20 x 0.0381 x 1.45 = 44.20, plus (4 + 2) x 3.5 x 1.25 = 26.25, for a total of 70.45.
-        mEl = CLng(Int(Width / (5 * 5))) * TubesHigh * (TP / 1000) * 1.45 + (4 + CLng(Int((TubesHigh * (TP / 1000)) / 0.65) * 2)) * ((Width / 400) + 1) * 1.25
-
-        Eliminator_Costing = mEl
+        Eliminator_Costing = CLng(Int(Width / (5 * 5))) * TubesHigh * (TP / 1000) * CV.CV21 + (4 + CLng(Int((TubesHigh * (TP / 1000)) / 0.65) * 2)) * ((Width / 400) + 1) * CV.CV22
     End Function
 
 #Disable Warning BC42301 ' XML comment tag should be followed by single quote character
@@ -988,8 +978,8 @@ Friend Class StraightCosting
         mCPF = 0
         mCPP = 0
 
-        If CasingMat = 0 Then
-            mC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mC1 = CV.CV23
         ElseIf CasingMat = Heatpipe_Library.CasingMat.Stainless_316 Then
             mC1 = 24
         Else
@@ -1030,8 +1020,8 @@ Friend Class StraightCosting
         ' Labour uses the base side plate formula at 0.6 instead of 0.5, and the sheet area gets
         ' 10% extra. This matches CombiCosting.Perforated_Base_Cost.
         mPBP = (0.6 * (4.405 * Width / 1000 + 13.15 + (Rows - 1) * 0.784) * 12) ' slip labour cost
-        If CasingMat = 0 Then
-            mPBC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mPBC1 = CV.CV23
         ElseIf CasingMat = Heatpipe_Library.CasingMat.Stainless_316 Then
             mPBC1 = 24
         Else
@@ -1066,8 +1056,8 @@ Friend Class CombiCosting
         mCPF = 0
         mCPP = 0
 
-        If CasingMat = 0 Then
-            mC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mC1 = CV.CV23
 
         ElseIf (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
             mC1 = 24
@@ -1105,8 +1095,8 @@ Friend Class CombiCosting
 
 
         mPBP = 0.6 * (4.405 * Width / 1000 + 13.15 + (Rows - 1) * 0.784) * 12  ' slip labour cost
-        If CasingMat = 0 Then
-            mPBC1 = 5.65
+        If CasingMat = Heatpipe_Library.CasingMat.Galvanised Then
+            mPBC1 = CV.CV23
         ElseIf (CasingMat = Heatpipe_Library.CasingMat.Stainless_316) Then
             mPBC1 = 24
         Else
@@ -1129,10 +1119,6 @@ End Class
 
 Friend Class CV        ' COSTING VARIABLES
 
-    ''' <summary>
-    ''' The costing methods above write these figures as literals instead of reading these
-    ''' constants, so changing a value here does not change their results.
-    ''' </summary>
     Friend Const CV1 As Double = 18.61   ' ALUMINIUM FIN COST PER KG
     Friend Const CV2 As Double = 46.68   ' COPPER FIN COST PER KG
     Friend Const CV3 As Double = 22.61   ' VINYL FIN COST PER KG
