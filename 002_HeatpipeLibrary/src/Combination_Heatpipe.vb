@@ -1541,14 +1541,14 @@ Line54:
     End Sub
 
     Sub RefrigSideResistance()
-        Dim mRi As Double
+        Dim RefrigSide_hi As Double
         If Tube_Type = Tube.Plain_Tube Then
-            mRi = 4000
+            RefrigSide_hi = 4000
         Else
-            mRi = 6000
+            RefrigSide_hi = 6000
         End If
 
-        RefrigSide_Ri = (1 / mRi) * Me.SurfaceRatio
+        RefrigSide_Ri = (1 / RefrigSide_hi) * Me.SurfaceRatio
 
     End Sub
     Friend Sub ConnectionSizeCalculate()
@@ -1754,16 +1754,16 @@ Line54:
             Next j
         Next i
 
-        Dim Areaquick As Integer
-        Areaquick = 0
+        Dim SmallCoil As Integer
+        SmallCoil = 0
 
         ' Small coils (under 24 tubes, width up to 2000) with fluid hotter than the air and below
         ' 110 also get the one- and two-circuit options 1B and 2B.
         If TubesHigh < 24 And Width <= 2000 And AirOnDB < FluidTempOn And FluidTempOn < 110 Then
-            Areaquick = 1
+            SmallCoil = 1
         End If
 
-        If Areaquick = 1 Then
+        If SmallCoil = 1 Then
             CircuitArray(1, 1) = "1B"
             CircuitArray(1, 2) = "H"
 
@@ -1894,20 +1894,20 @@ Line54:
     Sub CalcRefrigCircuitType()
 
         Dim i As Integer
-        Dim RefrigVelocity As Double
-        Dim TubeVelocityLimit As Double
+        Dim DutyPerCircuit As Double
+        Dim DutyPerCircuitLimit As Double
 
         If Me.Tube_Diameter = TubeDia.Tube_Dia_12mm Then
-            TubeVelocityLimit = 4
+            DutyPerCircuitLimit = 4
         Else
-            TubeVelocityLimit = 6
+            DutyPerCircuitLimit = 6
         End If
 
         FlagHighPD = 0
         i = 0
 
-        RefrigVelocity = TubeVelocityLimit + 1
-        Do While RefrigVelocity >= TubeVelocityLimit
+        DutyPerCircuit = DutyPerCircuitLimit + 1
+        Do While DutyPerCircuit >= DutyPerCircuitLimit
             i = i + 1
             CircuitType = CircuitArray(NoRows, i)
             If CircuitType = "1B" Then
@@ -1931,7 +1931,7 @@ Line54:
             If CircuitType = "D" Then
                 NoCircuits = TubesHigh * 2
             End If
-            RefrigVelocity = Me.Duty / NoCircuits
+            DutyPerCircuit = Me.Duty / NoCircuits
             CircuitType = CircuitArray(NoRows, i)
             If CircuitType = "" Then
                 Exit Do
@@ -1957,7 +1957,7 @@ Line54:
             If CircuitType = "D" Then
                 NoCircuits = TubesHigh * 2
             End If
-            RefrigVelocity = Me.Duty / NoCircuits
+            DutyPerCircuit = Me.Duty / NoCircuits
         End If
         RefrigPD()
 
@@ -1967,11 +1967,9 @@ Line54:
     Dim mTubeHighDubai As Integer
     Friend ReadOnly Property TubesHighDubai() As Integer
         Get
-            Dim MinValue As Integer
             ' Truncates at a fixed 31.75 mm pitch whatever the tube size, and supplies the tube
             ' count in the coil code. Example: 800 mm gives 25.19, so 25.
-            MinValue = CInt(Fix(Me.Height / 31.75))
-            mTubeHighDubai = MinValue
+            mTubeHighDubai = CInt(Fix(Me.Height / 31.75))
             Return mTubeHighDubai
         End Get
     End Property
@@ -1979,13 +1977,11 @@ Line54:
     Dim mTubeHigh As Integer
     Friend ReadOnly Property TubesHigh() As Integer
         Get
-            Dim MinValue As Integer
             ' CInt rounds to nearest, ties to even, unlike TubesHighDubai, which truncates.
             ' Example: 800 mm at a 38.1 mm pitch is 20.997, giving 21. TubePitch is 0 until
             ' Tube_Diameter is set; the division then has no finite result and CInt throws an
             ' overflow.
-            MinValue = CInt(Me.Height / (Me.TubePitch * 1000))
-            mTubeHigh = MinValue
+            mTubeHigh = CInt(Me.Height / (Me.TubePitch * 1000))
             Return mTubeHigh
         End Get
     End Property
@@ -2003,10 +1999,10 @@ Line54:
     Friend Sub FluidPD()
         Dim Reynolds As Double
         Dim Friction As Double
-        Dim FrictionLoss As Double
+        Dim LengthOverDiameter As Double
         Dim Nr As Double
         Dim Hc As Single
-        Dim LComb As Double
+        Dim ReturnBends As Double
 
         Reynolds = FluidDensity * TubeVelocity * TubeID / (FluidViscosity * 0.001)
         'Calculate Wall Film Coefficent
@@ -2024,7 +2020,7 @@ Line54:
 
         '(2)
         'nr no rows in a circuit
-        LComb = Nr - 1
+        ReturnBends = Nr - 1
 
         ' Each return bend adds Hc to the equivalent length, and Nr is the number of tube passes
         ' per circuit. Example: 4 rows of 21 tubes in 10.5 circuits gives Nr 8 and 7 bends.
@@ -2035,9 +2031,9 @@ Line54:
         End If
 
         ' Equivalent length over bore diameter, for Darcy's f * (L/D) * velocity pressure.
-        FrictionLoss = ((Width / 1000) * Nr + LComb * Hc) / TubeID
+        LengthOverDiameter = ((Width / 1000) * Nr + ReturnBends * Hc) / TubeID
 
-        ActualBlockPD = Friction * FrictionLoss * VelocityPressure
+        ActualBlockPD = Friction * LengthOverDiameter * VelocityPressure
 
         ' Single- and double-circuit coils have no header, so there is no header loss.
         If CircuitType = "1B" Or CircuitType = "2B" Then
@@ -2057,7 +2053,7 @@ Line54:
     ''' </summary>
     Friend Sub FluidHeaderPD()
         Dim K As Double
-        Dim Hjoin, TubeAreaRatio As Double
+        Dim Hjoin, VelocityRatio As Double
         'Area of header pipe in ft^2
         Dim Dh(6) As Single
 
@@ -2155,11 +2151,11 @@ Line54:
             Hjoin = Hjoin * 0.56
         End If
 
-        TubeAreaRatio = TubeVelocity / Hjoin
+        VelocityRatio = TubeVelocity / Hjoin
 
         ' The loss coefficient falls as the tube velocity rises relative to the header velocity.
         ' Example: a ratio of 1 gives K = 10.2 - 4.6 + 4.4 = 10.
-        K = 10.2 / TubeAreaRatio ^ 2 - 4.6 / TubeAreaRatio + 4.4
+        K = 10.2 / VelocityRatio ^ 2 - 4.6 / VelocityRatio + 4.4
 
         ActualHeaderPD = K * VelocityPressure
 
@@ -2177,7 +2173,7 @@ Line54:
         Dim Water As New Water
 
         Dim W1 As Double
-        Dim k1 As Double
+        Dim hAirOn As Double
         Dim SurfaceTempOn As Double
 
         Me.CalculationEndFlag = False
@@ -2185,7 +2181,7 @@ Line54:
         Tsurfb = Me.AirOnDewpoint
         'dew point temperature "saturated air can be cooled down to before
         'moisture condensate form on the tube surface (air on temp and rh%)
-        k1 = Air.enthalpy_dew_point(Me.BarometricPressure * 1000, AirOnDB, AirOnDewpoint)
+        hAirOn = Air.enthalpy_dew_point(Me.BarometricPressure * 1000, AirOnDB, AirOnDewpoint)
         ' enthalpy of moist air @ dewpoint
 
         If Me.FluidSelectionMode = SelectionMode_Fluid.Fluid_Off Then
@@ -2309,12 +2305,12 @@ Line54:
             ' Upper bracket is 97% of the enthalpy fall from the entering air to saturation at the
             ' surface temperature, in W. Example: 34000 J/kg at 2.42 kg/s gives 79.8 kW as the
             ' upper guess; the 3% lower guess is 2.5 kW.
-            Dutyguess(Counter2) = 0.97 * (k1 - Air.enthalpy_dew_point(Me.BarometricPressure * 1000, SurfaceTempOn, SurfaceTempOn)) * AirMassFlowRate
+            Dutyguess(Counter2) = 0.97 * (hAirOn - Air.enthalpy_dew_point(Me.BarometricPressure * 1000, SurfaceTempOn, SurfaceTempOn)) * AirMassFlowRate
             DutyUpperLimit = Dutyguess(Counter2)
         End If
 
         If Counter2 = 2 Then
-            Dutyguess(Counter2) = 0.03 * (k1 - Air.enthalpy_dew_point(Me.BarometricPressure * 1000, SurfaceTempOn, SurfaceTempOn)) * AirMassFlowRate
+            Dutyguess(Counter2) = 0.03 * (hAirOn - Air.enthalpy_dew_point(Me.BarometricPressure * 1000, SurfaceTempOn, SurfaceTempOn)) * AirMassFlowRate
             DutyLowerLimit = Dutyguess(Counter2)
         End If
 
@@ -2342,7 +2338,7 @@ Line54:
         'CalcOffairEnt calculates the gradient of the design line represents the change first and specific hfg2-hfg1
         ' first is exact as at this temperature there is no wall temperature corrections per row
         ' below calculates the enthalpy corresponding to the water leaving the lowest point on the first row
-        AirOffEnthalpyguess = k1 - Dutyguess(Counter2) / AirMassFlowRate
+        AirOffEnthalpyguess = hAirOn - Dutyguess(Counter2) / AirMassFlowRate
 
         'This establshes the liquid falling to the lowest level which removes heat from the
         'lowest row and acts as a precooling effect on the rows above
@@ -2355,7 +2351,7 @@ Line54:
             Me.Fluid_Flow_Rate = FluidMassFlowrateguess / FluidDensity * 1000 ' moved to l/s
         Else
             Dim MFR As Double
-            MFR = (k1 - AirOffEnthalpyguess) * AirMassFlowRate / (Ref.RefrigLatentHeat * 1000)
+            MFR = (hAirOn - AirOffEnthalpyguess) * AirMassFlowRate / (Ref.RefrigLatentHeat * 1000)
             Me.Fluid_Flow_Rate = MFR / FluidDensity * 1000
         End If
 
@@ -2649,14 +2645,14 @@ Line54:
             AirOffWguess = Air.W_wet_bulb(Me.BarometricPressure * 1000, AirOffDBguess, AirOffWBguess)
             ' SHR in percent: the total enthalpy drop less the latent part from the moisture
             ' removed, over the total, capped at 100.
-            SHR = 100 * ((k1 - AirOffEnthalpyguess - LatentHeatWater * (AirOnW - AirOffWguess)) / (k1 - AirOffEnthalpyguess))
+            SHR = 100 * ((hAirOn - AirOffEnthalpyguess - LatentHeatWater * (AirOnW - AirOffWguess)) / (hAirOn - AirOffEnthalpyguess))
             If SHR > 100 Then SHR = 100
             ' Duty in kW is the required sensible load divided by SHR. Example: 10 K with Cair
             ' 2468 W/K is 24.7 kW sensible, which at SHR 70 becomes 35.3 kW.
             Me.Duty = (AirOnDB - AirOffDB) * Cair / (SHR / 100) / 1000
             ' Ratio of the duty reached at the converged guess to the duty required.
-            Me.DutyMargin = (k1 - AirOffEnthalpyguess) * AirMassFlowRate / (Me.Duty * 1000)
-            AirOffEnthalpy = k1 - Me.Duty * 1000 / AirMassFlowRate
+            Me.DutyMargin = (hAirOn - AirOffEnthalpyguess) * AirMassFlowRate / (Me.Duty * 1000)
+            AirOffEnthalpy = hAirOn - Me.Duty * 1000 / AirMassFlowRate
             AirOffWB = Air.wb_enthalpy_db(Me.BarometricPressure * 1000, AirOffDB, AirOffEnthalpy)
             If Me.Coil_Type = CoilType.Water Then
                 If FluidSelectionMode = SelectionMode_Fluid.Fluid_Off Then
@@ -2855,21 +2851,13 @@ Line54:
 
         Dim FinDens As String = String.Empty
         FinDens = FinDensity
-        Dim Dot As String = String.Empty
-        Dot = "."
         Dim Rows As String = String.Empty
         Rows = NoRows
-        Dim Dash As String = String.Empty
-        Dash = "-"
         Dim Tubes As String = String.Empty
         Tubes = TubesHighDubai
-        Dim tt As String = String.Empty
-        tt = "T"
-        Dim low_case_x As String = String.Empty
-        low_case_x = "x"
         Dim Width1 As String = String.Empty
         Width1 = Width
-        Coil_Code = TubeSize & LiquidType & CircType & FinDens & Dot & Rows & Dash & Tubes & tt & low_case_x & Width1
+        Coil_Code = TubeSize & LiquidType & CircType & FinDens & "." & Rows & "-" & Tubes & "Tx" & Width1
     End Sub
 #End Region
 
